@@ -127,6 +127,22 @@ Public Class MetroBackend
                 Return backColor
             Case AccentedColors.ForeColor
                 Return foreColor
+            Case AccentedColors.Silver
+                Return System.Drawing.Color.Silver
+            Case AccentedColors.Grey
+                Return System.Drawing.Color.Gray
+            Case AccentedColors.Red
+                Return System.Drawing.Color.FromArgb(229, 20, 0)
+            Case AccentedColors.XboxGreen
+                Return System.Drawing.Color.FromArgb(16, 124, 16)
+            Case AccentedColors.XboxOrange
+                Return System.Drawing.Color.FromArgb(247, 148, 29)
+            Case AccentedColors.XboxLime
+                Return System.Drawing.Color.FromArgb(155, 200, 72)
+            Case AccentedColors.Orange
+                Return System.Drawing.Color.FromArgb(250, 104, 0)
+            Case AccentedColors.Blue
+                Return System.Drawing.Color.FromArgb(0, 80, 239)
         End Select
     End Function
 
@@ -159,12 +175,15 @@ Public Class MetroBackend
             Case AccentedColors.ControlText
                 Return ActiveTheme.Brushes.ControlText
             Case AccentedColors.BackColor
-                ' BackColor and ForeColor are the only roles that build a new brush on each
-                ' call; every other role returns the theme's own brush object, so any
-                ' disposing has to tell the two apart.
+                ' BackColor, ForeColor and the fixed colours are the only roles that build a new
+                ' brush on each call; every other role returns the theme's own brush object, so
+                ' any disposing has to tell the two apart.
                 Return New SolidBrush(backColor)
             Case AccentedColors.ForeColor
                 Return New SolidBrush(foreColor)
+            Case AccentedColors.Silver, AccentedColors.Grey, AccentedColors.Red, AccentedColors.XboxGreen,
+                 AccentedColors.XboxOrange, AccentedColors.XboxLime, AccentedColors.Orange, AccentedColors.Blue
+                Return New SolidBrush(GetThemedColor(themeColor, backColor, foreColor))
             ' An AccentedColors value with no case here yields Nothing.
             Case Else : Return Nothing
         End Select

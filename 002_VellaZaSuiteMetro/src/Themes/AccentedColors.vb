@@ -20,5 +20,21 @@ Namespace Themes
         ControlDark
         ControlText
         ControlGreyText
+        ' Fixed colours that do not follow the theme.
+        Silver
+        Grey
+        Red
+        XboxGreen
+        XboxOrange
+        XboxLime
+        Orange
+        Blue
+        ' Other names for the slots above; they take the same stored numbers.
+        Accent1 = Accent
+        Primary_Accent = Accent
+        Theme = Accent
+        Highlighted = Accent
+        Grey_Text = ControlGreyText
+        [Default] = ForeColor
     End Enum
 End Namespace

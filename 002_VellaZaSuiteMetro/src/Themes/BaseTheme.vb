@@ -150,7 +150,7 @@ Namespace Themes
                 Set(value As Color)
                     _accent = value
                     AccentText = Color.White
-                    AccentGreyText = Utility.Color.ChangeColorBrightness(Color.Black, 210)
+                    AccentGreyText = Utility.ColorHelper.ChangeColorBrightness(Color.Black, 210)
 
                     ' Color.FromArgb(alpha, Color.Black) keeps black and only sets opacity, so
                     ' these shades darken whatever lies beneath them. The alphas rise from
@@ -163,7 +163,7 @@ Namespace Themes
                     ControlDark = Color.FromArgb(70, Color.Black)
                     ControlDarkDark = Color.FromArgb(120, Color.Black)
                     ControlText = Color.Black
-                    ControlGreyText = Utility.Color.ChangeColorBrightness(ControlText, 180)
+                    ControlGreyText = Utility.ColorHelper.ChangeColorBrightness(ControlText, 180)
 
                     WindowBackColor = SystemColors.Window
 
@@ -189,7 +189,7 @@ Namespace Themes
                     AccentDarkDark = Color.FromArgb(200, ControlPaint.Dark(_accent, 0.1F))
                     AccentDarkest = Color.FromArgb(235, ControlPaint.Dark(_accent, 0.1F))
                     ' The contrasting colour is kept faint at alpha 50, about 20% opaque.
-                    AccentContrast = Color.FromArgb(50, Utility.Color.GetContrastingColor(_accent))
+                    AccentContrast = Color.FromArgb(50, Utility.ColorHelper.GetContrastingColor(_accent))
                     ' The disabled shade is the accent itself at alpha 70, about 27% opaque. Any
                     ' alpha the accent already had is replaced, not combined.
                     AccentDisabled = Color.FromArgb(70, _accent)

@@ -16,7 +16,7 @@ Namespace Themes
             MyBase.Colors.AccentDark = System.Drawing.Color.FromArgb(128, System.Windows.Forms.ControlPaint.Dark(MyBase.Colors.Accent, 0.01))
             MyBase.Colors.AccentDarkDark = System.Drawing.Color.FromArgb(235, System.Windows.Forms.ControlPaint.Dark(MyBase.Colors.Accent, 0.1))
             ' For example, accent (0, 120, 215) gives contrast (255, 255, 0) at alpha 50.
-            MyBase.Colors.AccentContrast = System.Drawing.Color.FromArgb(50, Utility.Color.GetContrastingColor(MyBase.Colors.Accent))
+            MyBase.Colors.AccentContrast = System.Drawing.Color.FromArgb(50, Utility.ColorHelper.GetContrastingColor(MyBase.Colors.Accent))
             MyBase.Colors.AccentDisabled = System.Drawing.Color.FromArgb(70, MyBase.Colors.Accent)
             MyBase.Colors.AccentText = System.Drawing.Color.White
             MyBase.Colors.AccentGreyText = System.Drawing.Color.FromArgb(128, System.Drawing.Color.White)

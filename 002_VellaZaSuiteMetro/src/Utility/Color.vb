@@ -3,7 +3,7 @@ Imports System.Drawing.Drawing2D
 Namespace Utility
 
     <System.Xml.Serialization.XmlType("Metro.Utility.Color")>
-    Public Class Color
+    Public Class ColorHelper
 
 #Region "Methods"
 

@@ -329,6 +329,7 @@ Namespace Forms.Controls
             Square
             Horizontal
             Vertical
+            Marquee = Horizontal
         End Enum
         <EditorBrowsable(EditorBrowsableState.Advanced)> _
         Public Enum Directions

@@ -17,6 +17,10 @@ Namespace Forms.Controls
             Header2
             Header3
             Header4
+            ' Other names for the sizes above.
+            Level1 = Header1
+            Large = Header1
+            H2 = Header2
         End Enum
 #End Region
 

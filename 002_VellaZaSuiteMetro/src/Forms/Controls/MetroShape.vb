@@ -40,6 +40,7 @@ Public Class MetroShape
         None
         Line
         Circle
+        Ellipse = Circle
     End Enum
     Private _shape As Shapes = Shapes.Line
     <Category("Appearance"), Description("The type of shape to be drawn."), Browsable(True), DefaultValue(GetType(Shapes), "Line")>

@@ -9,7 +9,7 @@ Namespace Forms.Controls.Internal
     <System.ComponentModel.DefaultProperty("EndColor")>
     <System.ComponentModel.DefaultEvent("ColorChanging")>
     <System.Drawing.ToolboxBitmap(GetType(ColorRamp), "ColorRamp.bmp")>
-    Friend Class ColorRamp
+    Public Class ColorRamp
         Inherits System.ComponentModel.Component
 
         Private components As System.ComponentModel.IContainer
@@ -179,6 +179,35 @@ Namespace Forms.Controls.Internal
         End Property
         Private _steps As Integer = 32
 
+        ''' <summary>
+        ''' Once plays the ramp a single time in the current Direction. BoundaryBounce turns round
+        ''' at either end, so the colour runs back and forth until PlayLimit passes have played.
+        ''' </summary>
+        Public Property AnimationMode() As AnimationModes
+            Get
+                Return _animationMode
+            End Get
+            Set(ByVal value As AnimationModes)
+                _animationMode = value
+            End Set
+        End Property
+        Private _animationMode As AnimationModes = AnimationModes.Once
+
+        ''' <summary>
+        ''' The number of passes BoundaryBounce plays before it stops at an end. 0 bounces until
+        ''' StopAnimation or FinishAnimation.
+        ''' </summary>
+        Public Property PlayLimit() As Integer
+            Get
+                Return _playLimit
+            End Get
+            Set(ByVal value As Integer)
+                _playLimit = value
+            End Set
+        End Property
+        Private _playLimit As Integer
+        Private _playCount As Integer
+
         Public Property AnimationInterval() As Integer
             Get
                 Return Me.tmrAnimation.Interval
@@ -283,6 +312,7 @@ Namespace Forms.Controls.Internal
             ' CreateRamp disables the timer and throws on invalid settings, so a failed call
             ' leaves the animation stopped.
             Me.CreateRamp()
+            Me._playCount = 0
             Me.tmrAnimation.Enabled = True
 
         End Sub
@@ -309,6 +339,16 @@ Namespace Forms.Controls.Internal
         End Sub
 
         Private Sub tmrAnimation_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmrAnimation.Tick
+            ' At an end, BoundaryBounce counts one pass and turns round, unless that was the last
+            ' pass; then the end checks below stop the timer there.
+            If Me._animationMode = AnimationModes.BoundaryBounce AndAlso Me._ramp.Count > 1 AndAlso
+                If(Me._direction = ColorRamp.Directions.Forwards, Me._rampIndex >= Me._ramp.Count - 1, Me._rampIndex = 0) Then
+                Me._playCount += 1
+                If Me._playLimit <= 0 OrElse Me._playCount < Me._playLimit Then
+                    Me._direction = If(Me._direction = ColorRamp.Directions.Forwards, ColorRamp.Directions.Backwards, ColorRamp.Directions.Forwards)
+                End If
+            End If
+
             If Me._direction = ColorRamp.Directions.Forwards Then
 
                 ' Reaching the end takes two ticks. The tick that lands on the last index raises
@@ -428,6 +468,12 @@ Namespace Forms.Controls.Internal
         Public Enum Directions
             Forwards = 0
             Backwards = 1
+        End Enum
+
+        <System.ComponentModel.EditorBrowsable(System.ComponentModel.EditorBrowsableState.Advanced)>
+        Public Enum AnimationModes
+            Once = 0
+            BoundaryBounce = 1
         End Enum
 #End Region
 

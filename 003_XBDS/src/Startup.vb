@@ -57,7 +57,7 @@ Public Class Startup
     ' run.
     If App.State.ShouldExit Then Return
 
-    App.Settings.Application.EnablePlugins = ApplicationSettings.PluginModes.Enabled
+    App.Settings.Application.EnablePlugins = ApplicationSettings.PluginModes.ScanInstantiateInitialize
 
     App.Updates.Options = UpdateChecker.CheckOptions.EnableUpdates
     App.Updates.ApplicationId = APPLICATION_IDENTIFIER
@@ -68,7 +68,7 @@ Public Class Startup
     ' The plugin host must exist before Plugin.Handler.Initialize, which writes to Host.Forms.
     Plugin.Handler._host = New Plugin.Host(App)
 
-    _appSettings = App.Initialize(Of Types.Settings)()
+    _appSettings = App.Initialize(Of Types.Settings)(Plugin.Handler._host)
     Common.Features.DisableEasterEggs = App.Parameters.Contains("noeggs", "disableeggs", "eggyfarts", "eggytrumps", "rickgrimesisegg")
     ' This must run before Setup_About, which looks up the "Application" custom web location
     ' added here.
@@ -84,7 +84,7 @@ Public Class Startup
     Core.Devices.Initialize()
 
     ' This blocks until the main form closes. The disposal calls below run only after that.
-    App.Run(Common.Forms.Main, RegisterFormOptions.EnableThemes)
+    App.Run(Common.Forms.Main, RegisterFormOptions.Theming)
 
     Plugin.Handler.Dispose()
     App.Dispose()
@@ -146,7 +146,7 @@ Public Class Startup
   Friend Shared Sub ToggleMainWindow()
     ' With an Unknown edition, Systray.Initialize sets no tray image or menu, so toggling is
     ' skipped here as well.
-    If Not Common.Features.Edition = Common.Features.EditionTypes.Unknown Then
+    If Not Common.Features.Edition = Common.Features.Editions.Unknown Then
       App.Systray.ToggleWindow(-16, -39)
       ' The label follows the state after the toggle. A minimized window offers "Show", any
       ' other state offers "Hide".

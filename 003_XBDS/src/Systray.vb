@@ -8,14 +8,14 @@ Friend Class Systray
   ''' With an Unknown edition, the tray keeps no image and no context menu.
   ''' </summary>
   Friend Shared Sub Initialize()
-    If Not Common.Features.Edition = Common.Features.EditionTypes.Unknown Then
+    If Not Common.Features.Edition = Common.Features.Editions.Unknown Then
       Startup.App.Systray.Image = My.Resources.glossy_battery_unknown_16
       Startup.App.Systray.ContextMenuStrip = Common.Forms.Main.ctxSystray
     End If
   End Sub
 
   Friend Shared Sub SetImage(batteryLevel As Types.Device.BatteryLevels)
-    If Not Common.Features.Edition = Common.Features.EditionTypes.Unknown Then
+    If Not Common.Features.Edition = Common.Features.Editions.Unknown Then
       ' Calls from other threads are queued onto the form's UI thread with BeginInvoke, which
       ' does not wait. The queued call re-enters SetImage on that thread.
       If Common.Forms.Main.InvokeRequired Then
@@ -30,16 +30,16 @@ Friend Class Systray
 
           Case Types.Device.BatteryLevels.Empty
             ' Any icon style other than Glossy uses the flat image set.
-            img = If(Startup.AppSettings.Gui.IconStyle = GuiSettings.IconStyles.Glossy, My.Resources.glossy_battery_empty_16, My.Resources.flat_battery_empty_16)
+            img = If(Startup.AppSettings.Gui.IconStyle = Types.SettingsClasses.Gui.IconStyles.Glossy, My.Resources.glossy_battery_empty_16, My.Resources.flat_battery_empty_16)
 
           Case Types.Device.BatteryLevels.Low
-            img = If(Startup.AppSettings.Gui.IconStyle = GuiSettings.IconStyles.Glossy, My.Resources.glossy_battery_low_16, My.Resources.flat_battery_low_16)
+            img = If(Startup.AppSettings.Gui.IconStyle = Types.SettingsClasses.Gui.IconStyles.Glossy, My.Resources.glossy_battery_low_16, My.Resources.flat_battery_low_16)
 
           Case Types.Device.BatteryLevels.Medium
-            img = If(Startup.AppSettings.Gui.IconStyle = GuiSettings.IconStyles.Glossy, My.Resources.glossy_battery_medium_16, My.Resources.flat_battery_medium_16)
+            img = If(Startup.AppSettings.Gui.IconStyle = Types.SettingsClasses.Gui.IconStyles.Glossy, My.Resources.glossy_battery_medium_16, My.Resources.flat_battery_medium_16)
 
           Case Types.Device.BatteryLevels.Full
-            img = If(Startup.AppSettings.Gui.IconStyle = GuiSettings.IconStyles.Glossy, My.Resources.glossy_battery_full_16, My.Resources.flat_battery_full_16)
+            img = If(Startup.AppSettings.Gui.IconStyle = Types.SettingsClasses.Gui.IconStyles.Glossy, My.Resources.glossy_battery_full_16, My.Resources.flat_battery_full_16)
 
         End Select
 

@@ -1142,9 +1142,9 @@ Namespace AppFramework
 		<System.Xml.Serialization.XmlType("VellaZa.Suite.Core.AppFramework.App.Serializers")>
 		Public Enum Serializers
 			''' <summary>
-			''' MicrosoftXml is 0 and Json is 1. The App default is Json.
+			''' Xml is 0 and Json is 1. The App default is Json.
 			''' </summary>
-			MicrosoftXml
+			Xml
 			Json
 		End Enum
 		<EditorBrowsable(EditorBrowsableState.Advanced)>

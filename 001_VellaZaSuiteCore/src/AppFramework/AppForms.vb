@@ -198,11 +198,11 @@ Namespace AppFramework
 			End Using
 		End Sub
 
-		Public Function ShowLog(Optional parent As Form = Nothing) As Logging
+		Public Function ShowLog(Optional parent As Form = Nothing) As Forms.Logging
 			' A single log window is kept. It is recreated only once disposed, and otherwise shown
 			' again and brought forward.
 			If Me.Parent.LoggingForm Is Nothing OrElse Me.Parent.LoggingForm.IsDisposed Then
-				Me.Parent.LoggingForm = New Logging(Me.Parent)
+				Me.Parent.LoggingForm = New Forms.Logging(Me.Parent)
 				Me.Parent.LoggingForm.Show(parent)
 			Else
 				Me.Parent.LoggingForm.Visible = True
@@ -297,6 +297,12 @@ Namespace AppFramework
 			Auto = 65536
 			MetricsAll = 39
 			All = 63
+			''' <summary>
+			''' Asked for by forms that are toggled open and shut. Register keeps these with the form
+			''' and does not act on them.
+			''' </summary>
+			HandleMessagesAfterClose = 128
+			NoRepopulateUserSettings = 256
 		End Enum
 #End Region
 	End Class

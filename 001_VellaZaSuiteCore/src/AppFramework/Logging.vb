@@ -251,7 +251,7 @@ Namespace AppFramework
 #Region " Friend Methods "
 
         Friend Sub Display(ByVal level As Levels)
-            Dim frm As Forms.LoggingForm = Me._parent.LoggingForm
+            Dim frm As Forms.Logging = Me._parent.LoggingForm
         End Sub
 
 

@@ -10,6 +10,8 @@ Imports System.Text.RegularExpressions
 Imports System.Windows.Forms
 Imports System.Xml.Serialization
 Imports VellaZa.Suite.Core.ExtensionMethodsEmpty
+Imports Color = System.Drawing.Color
+Imports Image = System.Drawing.Image
 Imports VellaZa.Suite.Core.Utility
 
 Namespace ExtensionMethods

@@ -526,8 +526,8 @@ Namespace Utility
             Dim pathOut As GraphicsPath = New GraphicsPath()
             Dim aPoint As Point = New Point(0, 0)
             Dim backTextRenderingHintdef = graphics.TextRenderingHint
-            Dim TextBrush As SolidBrush = New SolidBrush(Color.White)
-            Dim TextPen As Pen = New Pen(Color.Black)
+            Dim TextBrush As SolidBrush = New SolidBrush(Drawing.Color.White)
+            Dim TextPen As Pen = New Pen(Drawing.Color.Black)
             Dim cnt = 0
             Dim b As SizeF
             ' Text is drawn without antialiasing while the loop runs. The caller's hint is
@@ -556,8 +556,8 @@ Namespace Utility
                 rtb.SelectionLength = 1
                 ' The fill comes from the character's text colour and the outline from its
                 ' background colour.
-                TextBrush.Color = CType(rtb.SelectionColor, Color)
-                TextPen.Color = CType(rtb.SelectionBackColor, Color)
+                TextBrush.Color = CType(rtb.SelectionColor, Drawing.Color)
+                TextPen.Color = CType(rtb.SelectionBackColor, Drawing.Color)
                 graphics.DrawPath(TextPen, pathOut)
                 ' The fill is drawn one pixel left of the path origin to sit inside the widened
                 ' outline.
@@ -583,7 +583,7 @@ Namespace Utility
         ''' <param name="shadow">Weather to draw a shadow.</param>
         ''' <remarks>DrawGelDrop(Gel)</remarks>
         Public Shared Sub DrawGelDrop(ByVal graphics As Drawing.Graphics, ByVal bounds As RectangleF,
-                                      ByVal colorIn As Color,
+                                      ByVal colorIn As Drawing.Color,
                                       ByVal shadow As Boolean)
             ' fact is 1% of the bounds, so every later offset scales with the drop. Example:
             ' bounds of 200x100 give a fact of 2x1.
@@ -607,7 +607,7 @@ Namespace Utility
                 ' bounds are used for all later drawing.
                 path.AddEllipse(bounds)
                 ' Draw Shadow
-                Dim palette As SolidBrush = New SolidBrush(Color.FromArgb(64, Color.Black))
+                Dim palette As SolidBrush = New SolidBrush(Drawing.Color.FromArgb(64, Drawing.Color.Black))
                 graphics.FillPath(palette, path)
                 palette.Dispose()
             Else
@@ -621,13 +621,13 @@ Namespace Utility
             pathBrush.CenterPoint = New PointF((bounds.Left + bounds.Width / 2), (bounds.Bottom + 33 * fact.Height))
             pathBrush.CenterColor = LightenColor(colorIn, 60)
             pathBrush.SetSigmaBellShape(0.96F)
-            Dim surround As Color = colorIn
+            Dim surround As Drawing.Color = colorIn
             ' Very light colours are darkened 16% so the rim still contrasts with the lightened
             ' centre.
             If surround.GetBrightness >= 0.8 Then
                 surround = DarkenColor(surround, 16)
             End If
-            pathBrush.SurroundColors = New Color() {surround}
+            pathBrush.SurroundColors = New Drawing.Color() {surround}
             graphics.FillEllipse(pathBrush, bounds)
             pathBrush.Dispose()
             path.Dispose()
@@ -677,7 +677,7 @@ Namespace Utility
             Dim gr As Drawing.Graphics = Drawing.Graphics.FromImage(image)
 
             Dim newgr As Drawing.Graphics = Drawing.Graphics.FromImage(overlayImage)
-            newgr.Clear(Color.FromArgb(alpha, overlayColour))
+            newgr.Clear(Drawing.Color.FromArgb(alpha, overlayColour))
 
             gr.DrawImage(overlayImage, 0, 0)
             gr.Dispose()
@@ -856,7 +856,7 @@ Namespace Utility
         ''' <param name="colorIn">The color to lighten.</param>
         ''' <param name="percent">The percentage to lighten.</param>
         ''' <returns>The lighted color.</returns>
-        Public Shared Function LightenColor(ByVal colorIn As Color, ByVal percent As Integer) As Color
+        Public Shared Function LightenColor(ByVal colorIn As Drawing.Color, ByVal percent As Integer) As Drawing.Color
             If (percent < 0) OrElse (percent > 100) Then
                 Throw New ArgumentOutOfRangeException("percent", String.Format("{0} range is 0 - 100", "percent"))
             End If
@@ -868,7 +868,7 @@ Namespace Utility
             Dim red As Integer = colorIn.R + CInt(((255 - colorIn.R) / 100) * percent)
             Dim green As Integer = colorIn.G + CInt(((255 - colorIn.G) / 100) * percent)
             Dim blue As Integer = colorIn.B + CInt(((255 - colorIn.B) / 100) * percent)
-            Return Color.FromArgb(alpha, red, green, blue)
+            Return Drawing.Color.FromArgb(alpha, red, green, blue)
         End Function
 
         ''' <summary>
@@ -877,7 +877,7 @@ Namespace Utility
         ''' <param name="colorIn">The color to darken.</param>
         ''' <param name="percent">The percentage to darken.</param>
         ''' <returns>The darkened color.</returns>
-        Public Shared Function DarkenColor(ByVal colorIn As Color, ByVal percent As Integer) As Color
+        Public Shared Function DarkenColor(ByVal colorIn As Drawing.Color, ByVal percent As Integer) As Drawing.Color
             If (percent < 0) OrElse (percent > 100) Then
                 Throw New ArgumentOutOfRangeException("percent", String.Format("{0} range is 0 - 100", "percent"))
             End If
@@ -888,7 +888,7 @@ Namespace Utility
             Dim red As Integer = colorIn.R - CInt((colorIn.R / 100) * percent)
             Dim green As Integer = colorIn.G - CInt((colorIn.G / 100) * percent)
             Dim blue As Integer = colorIn.B - CInt((colorIn.B / 100) * percent)
-            Return Color.FromArgb(alpha, red, green, blue)
+            Return Drawing.Color.FromArgb(alpha, red, green, blue)
         End Function
 
 #End Region

@@ -48,6 +48,10 @@ Friend Class Features
     Free
     Home
     Enterprise
+    ''' <summary>
+    ''' No edition; never Free, so the Free edition keeps its tray icon and menu.
+    ''' </summary>
+    Unknown = -1
   End Enum
 #End Region
 #End Region

@@ -1,6 +1,7 @@
 Imports Microsoft
 Imports System.Xml.Serialization
 Imports VellaZa.Suite.Metro, VellaZa.Suite.Core
+Imports VellaZa.Suite.Core.ExtensionMethods
 
 Namespace Common
 #Region "Class: Common.Settings"
@@ -40,7 +41,7 @@ Namespace Common
       ' is assigned to itself so its setter runs again under the new settings.
       If Forms.Main.IsStartingUp Then
         With Forms.Main.picBatteryLevel
-          If Not Startup.AppSettings.Gui.IconStyle = Controls.Styles.Flat Then
+          If Not Startup.AppSettings.Gui.IconStyle = Types.SettingsClasses.Gui.IconStyles.Flat Then
             .Image = My.Resources.glossy_battery_unknown_128.Opacity(0.5F)
           Else
             .Image = My.Resources.flat_battery_unknown_128.Opacity(0.5F)

@@ -56,7 +56,7 @@ Namespace Core
     ''' </summary>
     Friend Shared Sub Initialize()
       ' Any version other than XInput 1.4 is logged as 1.3.
-      Startup.App.Logging.Add($"Using version {If(XInput.GetXInputVersion(False) = XInput.XInputVersions.XInput14, "1.4", "1.3")} of XInput.", AppFramework.Logging.Levels.Good, "Startup")
+      Startup.App.Logging.Add($"Using version {If(XInput.GetXInputVersion(False) = XInput.XInputVersions.XInput14, "1.4", "1.3")} of XInput.", AppFramework.Logging.Levels.Information, "Startup")
       List = New Dictionary(Of DeviceIndexes, Types.Device)
       ' DeviceIndex must equal the key's enum value (0-3), because the key is passed to XInput as
       ' the user index.
@@ -151,7 +151,7 @@ Namespace Core
       ' mocked battery values.
       If Not _device.IsMocked Then
         Try
-          _device.IsGamepadValid = XInput.GetBatteryInformation(deviceIndex, XInput.BatteryDeviceTypes.BDT_Gamepad, _battery)
+          _device.IsGamepadValid = XInput.GetBatteryInformation(deviceIndex, XInput.BatteryDeviceType.BATTERY_DEVTYPE_GAMEPAD, _battery)
         Catch ex As System.DllNotFoundException
           ErrorDuringXInputInitialisation = True
           Common.Forms.ShowXInputNotAvailable()
@@ -168,7 +168,7 @@ Namespace Core
         ' A failed query or a not-connected battery disconnects the device and returns before the
         ' headset is queried.
         If Not _device.IsGamepadValid OrElse
-         (_battery.BatteryType = Core.XInput.BatteryDeviceTypes.BDT_Not_Connected) Then
+         (_battery.BatteryType = Core.XInput.BatteryTypes.BATTERY_TYPE_DISCONNECTED) Then
           _device.Disconnect()
           Return _device
         Else
@@ -178,7 +178,7 @@ Namespace Core
       If Not _device.IsMocked Then
         ' The headset query sits outside the Try, so an exception here reaches the caller.
         ' _battery is reused for the headset result.
-        _device.HasHeadset = XInput.GetBatteryInformation(deviceIndex, XInput.BatteryDeviceTypes.BDT_Headset, _battery)
+        _device.HasHeadset = XInput.GetBatteryInformation(deviceIndex, XInput.BatteryDeviceType.BATTERY_DEVTYPE_HEADSET, _battery)
       End If
       ' For mocked devices, HasHeadset keeps its mocked value.
       If Not _device.HasHeadset Then
@@ -238,17 +238,17 @@ Namespace Core
                                                ByRef batteryType As Types.Device.BatteryTypes,
                                                ByRef batteryLevel As Types.Device.BatteryLevels)
       Select Case batteryInfo.BatteryType
-        Case XInput.BatteryDeviceTypes.BDT_Not_Connected : batteryType = Types.Device.BatteryTypes.Disconnected
-        Case XInput.BatteryDeviceTypes.BDT_Wired : batteryType = Types.Device.BatteryTypes.Wired
-        Case XInput.BatteryDeviceTypes.BDT_Alkaline : batteryType = Types.Device.BatteryTypes.Alkaline
-        Case XInput.BatteryDeviceTypes.BDT_Nimh : batteryType = Types.Device.BatteryTypes.NiMH
-        Case XInput.BatteryDeviceTypes.BDT_Unknown : batteryType = Types.Device.BatteryTypes.Unknown
+        Case XInput.BatteryTypes.BATTERY_TYPE_DISCONNECTED : batteryType = Types.Device.BatteryTypes.Disconnected
+        Case XInput.BatteryTypes.BATTERY_TYPE_WIRED : batteryType = Types.Device.BatteryTypes.Wired
+        Case XInput.BatteryTypes.BATTERY_TYPE_ALKALINE : batteryType = Types.Device.BatteryTypes.Alkaline
+        Case XInput.BatteryTypes.BATTERY_TYPE_NIMH : batteryType = Types.Device.BatteryTypes.NiMH
+        Case XInput.BatteryTypes.BATTERY_TYPE_UNKNOWN : batteryType = Types.Device.BatteryTypes.Unknown
       End Select
       Select Case batteryInfo.BatteryLevel
-        Case XInput.BatteryLevels.BatteryLevelEmpty : batteryLevel = Types.Device.BatteryLevels.Empty
-        Case XInput.BatteryLevels.BatteryLevelLow : batteryLevel = Types.Device.BatteryLevels.Low
-        Case XInput.BatteryLevels.BatteryLevelMedium : batteryLevel = Types.Device.BatteryLevels.Medium
-        Case XInput.BatteryLevels.BatteryLevelFull : batteryLevel = Types.Device.BatteryLevels.Full
+        Case XInput.BatteryLevels.BATTERY_LEVEL_EMPTY : batteryLevel = Types.Device.BatteryLevels.Empty
+        Case XInput.BatteryLevels.BATTERY_LEVEL_LOW : batteryLevel = Types.Device.BatteryLevels.Low
+        Case XInput.BatteryLevels.BATTERY_LEVEL_MEDIUM : batteryLevel = Types.Device.BatteryLevels.Medium
+        Case XInput.BatteryLevels.BATTERY_LEVEL_FULL : batteryLevel = Types.Device.BatteryLevels.Full
       End Select
     End Sub
 

@@ -37,7 +37,7 @@ Friend Class Notifications
             _synth = New SpeechSynthesizer
             Return True
         Catch ex As Exception
-            App.Logging.Add($"Error initialising speech synthesis engine: {ex.Message}", VellaZa.Suite.Core.AppFramework.Logging.Levels.Error, "Speech")
+            App.Logging.Add($"Error initialising speech synthesis engine: {ex.Message}", VellaZa.Suite.Core.AppFramework.Logging.Levels.Warning, "Speech")
             Return False
         End Try
     End Function
@@ -75,7 +75,7 @@ Friend Class Notifications
 
     Friend Shared Sub Say(ByVal device As Types.Device)
         ' Speaks nothing in the Freeware edition or when battery events are turned off.
-        If Common.Features.Edition = Common.Features.Editions.Freeware Then Exit Sub
+        If Common.Features.Edition = Common.Features.Editions.Free Then Exit Sub
         If Common.Features.BatteryEvents = False Then Exit Sub
 
         If _synth Is Nothing Then
@@ -103,7 +103,7 @@ Friend Class Notifications
         ' Placeholders are filled before logging so the log holds the text that is actually
         ' spoken.
         phrase = EncodeText(phrase, device)
-        App.Logging.Add($"Notifications.Say: {phrase}", VellaZa.Suite.Core.AppFramework.Logging.Levels.Info, "Notifications")
+        App.Logging.Add($"Notifications.Say: {phrase}", VellaZa.Suite.Core.AppFramework.Logging.Levels.Information, "Notifications")
         ' SpeakAsync queues the phrase and returns at once; Stop cancels whatever is still queued.
         Synth.SpeakAsync(phrase)
     End Sub
@@ -129,7 +129,7 @@ Friend Class Notifications
     End Sub
 
     Friend Shared Sub Toast(ByVal title As String, ByVal text As String, Optional ByVal type As Windows.Forms.ToolTipIcon = Windows.Forms.ToolTipIcon.Info)
-        If Common.Features.Edition = Common.Features.Editions.Freeware Then Exit Sub
+        If Common.Features.Edition = Common.Features.Editions.Free Then Exit Sub
         If Common.Features.BatteryEvents = False Then Exit Sub
         If App.Systray.NotifyIcon Is Nothing Then Exit Sub
         With App.Systray.NotifyIcon
@@ -139,11 +139,11 @@ Friend Class Notifications
             ' ShowBalloonTip takes the timeout in milliseconds.
             .ShowBalloonTip(AppSettings.Advanced.ToastTimeout)
         End With
-        App.Logging.Add($"Notifications.Toast: {text}", VellaZa.Suite.Core.AppFramework.Logging.Levels.Info, "Notifications")
+        App.Logging.Add($"Notifications.Toast: {text}", VellaZa.Suite.Core.AppFramework.Logging.Levels.Information, "Notifications")
     End Sub
 
     Friend Shared Sub Toast(ByVal device As Types.Device)
-        If Common.Features.Edition = Common.Features.Editions.Freeware Then Exit Sub
+        If Common.Features.Edition = Common.Features.Editions.Free Then Exit Sub
         If Common.Features.BatteryEvents = False Then Exit Sub
         If App.Systray.NotifyIcon Is Nothing Then Exit Sub
 

@@ -12,7 +12,7 @@ Public Class XInput
         ElseIf AppSettings.Advanced.XInputVersion = Types.SettingsClasses.Advanced.XInputVersionsUser.XInput13 Then
             Return XInput13.XInputGetBatteryInformation(uJoyID, uJoyID2, pBatteryInformation) = 0
         Else
-            If VellaZa.Suite.Controls.Utility.OperatingSystem.IsWindows8orAbove Then
+            If VellaZa.Suite.Metro.Utility.OperatingSystem.IsWindows8orAbove Then
                 'use new version of XInput
                 Return XInput14.XInputGetBatteryInformation(uJoyID, uJoyID2, pBatteryInformation) = 0
             Else
@@ -32,7 +32,7 @@ Public Class XInput
         ElseIf AppSettings.Advanced.XInputVersion = Types.SettingsClasses.Advanced.XInputVersionsUser.XInput13 Then
             Return XInputVersions.XInput13
         Else
-            If VellaZa.Suite.Controls.Utility.OperatingSystem.IsWindows8orAbove Then
+            If VellaZa.Suite.Metro.Utility.OperatingSystem.IsWindows8orAbove Then
                 Return XInputVersions.XInput14
             Else
                 Return XInputVersions.XInput13
@@ -55,7 +55,7 @@ Public Class XInput
             res = XInput13.XInputGetCapabilities(deviceIndex, XInputConstants.XINPUT_FLAG_GAMEPAD, caps)
             Return res = 0
         Else
-            If VellaZa.Suite.Controls.Utility.OperatingSystem.IsWindows8orAbove Then
+            If VellaZa.Suite.Metro.Utility.OperatingSystem.IsWindows8orAbove Then
                 Dim res As Integer
                 res = XInput14.XInputGetCapabilities(deviceIndex, XInputConstants.XINPUT_FLAG_GAMEPAD, caps)
                 Return res = 0
@@ -73,7 +73,7 @@ Public Class XInput
         ElseIf AppSettings.Advanced.XInputVersion = Types.SettingsClasses.Advanced.XInputVersionsUser.XInput13 Then
             Return XInput13.XInputGetState(deviceIndex, state)
         Else
-            If VellaZa.Suite.Controls.Utility.OperatingSystem.IsWindows8orAbove Then
+            If VellaZa.Suite.Metro.Utility.OperatingSystem.IsWindows8orAbove Then
                 Return XInput14.XInputGetState(deviceIndex, state)
             Else
                 Return XInput13.XInputGetState(deviceIndex, state)

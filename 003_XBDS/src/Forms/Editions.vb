@@ -4,7 +4,7 @@ Imports VellaZa.Suite.Metro
 Namespace Forms
 Class Editions
 
-    Private WithEvents ramp As VellaZa.Suite.Controls.ColorRamp
+    Private WithEvents ramp As VellaZa.Suite.Metro.Forms.Controls.Internal.ColorRamp
     Private highlightColor As Color
 
     Private Sub Editions_Load(sender As Object, e As EventArgs) Handles Me.Load
@@ -39,8 +39,8 @@ Class Editions
         ' Green at alpha 40 of 255, about 16% opaque. The ramp bounces between transparent and
         ' this colour, and PlayLimit 4 ends the flash on its own.
         highlightColor = Color.FromArgb(40, 0, 255, 0)
-        ramp = New VellaZa.Suite.Controls.ColorRamp(Color.Transparent, highlightColor, 22) With {
-            .AnimationMode = VellaZa.Suite.Controls.ColorRamp.AnimationModes.BoundaryBounce,
+        ramp = New VellaZa.Suite.Metro.Forms.Controls.Internal.ColorRamp(Color.Transparent, highlightColor, 22) With {
+            .AnimationMode = VellaZa.Suite.Metro.Forms.Controls.Internal.ColorRamp.AnimationModes.BoundaryBounce,
             .PlayLimit = 4
         }
         ramp.StartAnimation()
@@ -119,7 +119,7 @@ Class Editions
 
     End Sub
 
-    Private Sub Ramp_ColorChanging(sender As Object, e As VellaZa.Suite.Controls.ColorRamp.ColorChangedEventArgs) Handles ramp.ColorChanging
+    Private Sub Ramp_ColorChanging(sender As Object, e As VellaZa.Suite.Metro.Forms.Controls.Internal.ColorRamp.ColorChangedEventArgs) Handles ramp.ColorChanging
 
         gridFeatures.HighlightColor = e.Color
 

@@ -128,11 +128,11 @@ Public Class Main
         If (Startup.AppSettings.Startup.StartMinimised Or Startup.App.Parameters.Contains("minimize", "minimise", "hidden", "hide")) Then
             MetroBackend.ActiveTheme.FinishAnimation()
             Me.WindowState = FormWindowState.Minimized
-            If Common.Features.Edition <> Core.Enumerations.Edition.Freeware Then tmrMinimiseOnStartup.Enabled = True
+            If Common.Features.Edition <> Common.Features.Editions.Free Then tmrMinimiseOnStartup.Enabled = True
         End If
 
         tmrRegisteredPluginVersionCheck.Enabled = True
-        If Startup.App.Statistics.IsFirstLaunch AndAlso Common.Features.Edition = Core.Enumerations.Edition.Freeware Then tmrFirstTimeLaunch.Enabled = True
+        If Startup.App.Statistics.IsFirstLaunch AndAlso Common.Features.Edition = Common.Features.Editions.Free Then tmrFirstTimeLaunch.Enabled = True
 
         If Startup.AppSettings.Startup.HasUsedMenu = False Then
             picMenuIndicator.Visible = True
@@ -189,7 +189,7 @@ Public Class Main
                     Me.WindowState = FormWindowState.Minimized
                     ' These offsets match the ones in tmrMinimiseOnStartup_Tick; keep them in
                     ' step.
-                    If Common.Features.Edition <> Core.Enumerations.Edition.Freeware Then Startup.App.Systray.ToggleWindow(-16, -39)
+                    If Common.Features.Edition <> Common.Features.Editions.Free Then Startup.App.Systray.ToggleWindow(-16, -39)
                 End If
         End Select
 
@@ -314,7 +314,7 @@ Public Class Main
     Private Sub ctxMenu_BackupRestore_Click(sender As Object, e As EventArgs) Handles ctxMenu_BackupRestore.Click
 
         ' Freeware stops here before any backup setup runs.
-        If Common.Features.Edition = Core.Enumerations.Edition.Freeware Then
+        If Common.Features.Edition = Common.Features.Editions.Free Then
             Common.Messages.FreeEdition.NotAvailableInFreeEdition()
             Exit Sub
         End If
@@ -419,7 +419,7 @@ Public Class Main
         ' Disabled first so the tick runs once.
         tmrMinimiseOnStartup.Enabled = False
 
-        If Common.Features.Edition <> Core.Enumerations.Edition.Freeware Then
+        If Common.Features.Edition <> Common.Features.Editions.Free Then
             Startup.App.Systray.ToggleWindow(-16, -39)
         End If
 
@@ -454,6 +454,7 @@ Public Class Main
     Private Sub tmrFirstTimeLaunch_Tick(sender As Object, e As EventArgs) Handles tmrFirstTimeLaunch.Tick
 
         tmrFirstTimeLaunch.Enabled = False
+        If Common.Messages.Startup.FirstTimeLaunchFreewareEdition() Then Common.Forms.ShowEditions()
 
     End Sub
 
@@ -479,7 +480,7 @@ Public Class Main
         Dim accent_color As Color = MetroBackend.ActiveTheme.Colors.Accent
         Dim text_color As Color = SystemColors.ControlText
         ' Any icon style other than Glossy falls back to the flat image set.
-        Dim level_image As Bitmap = If(Startup.AppSettings.Gui.IconStyle <> Enumerations.BatteryIconStyles.Glossy, My.Resources.flat_battery_unknown_128.Opacity(0.5), My.Resources.glossy_battery_unknown_128.Opacity(0.5))
+        Dim level_image As Bitmap = If(Startup.AppSettings.Gui.IconStyle <> Types.SettingsClasses.Gui.IconStyles.Glossy, My.Resources.flat_battery_unknown_128.Opacity(0.5), My.Resources.glossy_battery_unknown_128.Opacity(0.5))
         Dim current_level As Types.Device.BatteryLevels = Types.Device.BatteryLevels.Unknown
 
         If Not _selectedDevice Is Nothing Then
@@ -529,7 +530,7 @@ Public Class Main
         labBattery_Level.ForeColor = text_color
         picBatteryLevel.Image = level_image
         ' The tray image is updated only outside the freeware edition.
-        If Common.Features.Edition <> Core.Enumerations.Edition.Freeware Then Systray.SetImage(current_level)
+        If Common.Features.Edition <> Common.Features.Editions.Free Then Systray.SetImage(current_level)
 
         ' Animates the window accent to the chosen colour over 260.
         MetroBackend.ActiveTheme.AnimateToAccent(accent_color, 260)

@@ -60,7 +60,7 @@ Friend Class Settings
 
             ' The upgrade notice shows only for the Notifications panel in Free edition. Every
             ' other switch hides it.
-            If Common.Features.Edition = CommonEnumerations.SoftwareEditions.Free AndAlso value = SettingsClasses.Gui.SettingsPanels.Notifications Then
+            If Common.Features.Edition = Common.Features.Editions.Free AndAlso value = SettingsClasses.Gui.SettingsPanels.Notifications Then
                 Me.ToggleNotice(True, Common.Help.OnlineDocumentation.DOMAIN_PRODUCT_PURCHASE)
 
             Else
@@ -110,15 +110,15 @@ Friend Class Settings
         Me.labDocumentation.BackColor = MetroBackend.ActiveTheme.Colors.Accent
         Me.ToolTip.SubtitleColor = MetroBackend.ActiveTheme.Colors.Accent
 
-        If Common.Features.Edition <> CommonEnumerations.SoftwareEditions.Free Then
+        If Common.Features.Edition <> Common.Features.Editions.Free Then
             Me.chkStartup_StartMinimised.Text = "Start &minimised to the system tray"
         End If
 
         ' These three controls are enabled only outside Free edition and when BatteryEvents is on.
         ' The speech text boxes and Play links stay enabled.
-        Me.lnkNotifications_ToastEvents_Test.Enabled = Common.Features.Edition <> CommonEnumerations.SoftwareEditions.Free AndAlso Common.Features.BatteryEvents
-        Me.chkNotifications_ToastEvents.Enabled = Common.Features.Edition <> CommonEnumerations.SoftwareEditions.Free AndAlso Common.Features.BatteryEvents
-        Me.chkNotifications_SpeakEvents.Enabled = Common.Features.Edition <> CommonEnumerations.SoftwareEditions.Free AndAlso Common.Features.BatteryEvents
+        Me.lnkNotifications_ToastEvents_Test.Enabled = Common.Features.Edition <> Common.Features.Editions.Free AndAlso Common.Features.BatteryEvents
+        Me.chkNotifications_ToastEvents.Enabled = Common.Features.Edition <> Common.Features.Editions.Free AndAlso Common.Features.BatteryEvents
+        Me.chkNotifications_SpeakEvents.Enabled = Common.Features.Edition <> Common.Features.Editions.Free AndAlso Common.Features.BatteryEvents
 
         ' Replaces the designer text, which also drops its "&u" mnemonic.
         Me.lnkNotice.Text = String.Format("Not available in {0} Edition; click for upgrade info", Common.Features.Edition.ToString)

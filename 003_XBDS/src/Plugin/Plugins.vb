@@ -41,7 +41,7 @@ Namespace Plugin
     Friend Shared ReadOnly Property Registered As VellaZa.Suite.Core.AppFramework.Plugins.Plugin
 
     Friend Shared Sub Initialize()
-      Host.Forms._main = My.Forms.Main
+      Host.Forms._main = Common.Forms.Main
 
       For Each plugin As VellaZa.Suite.Core.AppFramework.Plugins.Plugin In Startup.App.Plugins.List
         Startup.App.Plugins.Initialize(plugin)

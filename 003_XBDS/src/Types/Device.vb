@@ -222,7 +222,7 @@ Namespace Types
         ''' never the headset.
         ''' </summary>
         Friend Sub UpdateListViewItem()
-            Dim iconColour As Color
+            Dim iconColour As System.Drawing.Color
             ' The key is "<style>_battery:<level>". For example, Glossy at Low gives
             ' "glossy_battery:low". Image list keys must match this form.
             Dim iconKey As String = $"{Startup.AppSettings.Gui.IconStyle.ToString.ToLower}_battery:disconnected"
@@ -375,15 +375,15 @@ Namespace Types
         Friend Function GetBatteryLevelImage128(batteryLevel As BatteryLevels) As Bitmap
             Select Case batteryLevel
                 Case BatteryLevels.Full
-                    Return If(Startup.AppSettings.Gui.IconStyle = Types.Gui.IconStyles.Glossy, My.Resources.glossy_battery_full_128, My.Resources.flat_battery_full_128)
+                    Return If(Startup.AppSettings.Gui.IconStyle = Types.SettingsClasses.Gui.IconStyles.Glossy, My.Resources.glossy_battery_full_128, My.Resources.flat_battery_full_128)
                 Case BatteryLevels.Medium
-                    Return If(Startup.AppSettings.Gui.IconStyle = Types.Gui.IconStyles.Glossy, My.Resources.glossy_battery_medium_128, My.Resources.flat_battery_medium_128)
+                    Return If(Startup.AppSettings.Gui.IconStyle = Types.SettingsClasses.Gui.IconStyles.Glossy, My.Resources.glossy_battery_medium_128, My.Resources.flat_battery_medium_128)
                 Case BatteryLevels.Low
-                    Return If(Startup.AppSettings.Gui.IconStyle = Types.Gui.IconStyles.Glossy, My.Resources.glossy_battery_low_128, My.Resources.flat_battery_low_128)
+                    Return If(Startup.AppSettings.Gui.IconStyle = Types.SettingsClasses.Gui.IconStyles.Glossy, My.Resources.glossy_battery_low_128, My.Resources.flat_battery_low_128)
                 Case BatteryLevels.Empty
-                    Return If(Startup.AppSettings.Gui.IconStyle = Types.Gui.IconStyles.Glossy, My.Resources.glossy_battery_empty_128, My.Resources.flat_battery_empty_128)
+                    Return If(Startup.AppSettings.Gui.IconStyle = Types.SettingsClasses.Gui.IconStyles.Glossy, My.Resources.glossy_battery_empty_128, My.Resources.flat_battery_empty_128)
                 Case Else
-                    Return If(Startup.AppSettings.Gui.IconStyle = Types.Gui.IconStyles.Glossy, My.Resources.glossy_battery_unknown_128, My.Resources.flat_battery_unknown_128)
+                    Return If(Startup.AppSettings.Gui.IconStyle = Types.SettingsClasses.Gui.IconStyles.Glossy, My.Resources.glossy_battery_unknown_128, My.Resources.flat_battery_unknown_128)
             End Select
         End Function
 

@@ -22,7 +22,7 @@ Public Class Splash
 	End Property
 
 	Private Sub Splash_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-		SetPosition(Me, FormPosition.BottomRight, New General.Margin(8, 8))
+		Form.SetPosition(Me, FormPosition.BottomRight, New General.Margin(8, 8))
 	End Sub
 
 	''' <summary>

@@ -2,7 +2,7 @@ Imports System.ComponentModel
 Imports System.Runtime.Serialization
 Imports System.Windows.Forms
 Imports VellaZa.Suite.Controls.ExtensionMethods
-Imports VellaZa.Suite.Controls.ExtensionMethodsEmpty
+Imports VellaZa.Suite.Core.ExtensionMethodsEmpty
 Imports VellaZa.Suite.FileSystem.IO.Directory
 Imports VellaZa.Suite.FileSystem.IO.Directory.FileItems
 Imports VellaZa.Suite.FileSystem.IO.File

@@ -1,6 +1,6 @@
 Imports System.Xml.Serialization
 Imports VellaZa.Suite.Controls.ExtensionMethods
-Imports VellaZa.Suite.Controls.ExtensionMethodsEmpty
+Imports VellaZa.Suite.Core.ExtensionMethodsEmpty
 Imports System.ComponentModel
 Imports Newtonsoft.Json
 

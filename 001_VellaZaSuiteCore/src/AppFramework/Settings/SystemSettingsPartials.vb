@@ -6,7 +6,6 @@ Imports VellaZa.Suite.Controls.ExtensionMethods
 Imports System.Collections.ObjectModel
 Imports Newtonsoft.Json
 Imports System.Runtime.Serialization
-Imports System.Windows.Forms
 
 Namespace AppFramework.Settings
 

@@ -414,7 +414,7 @@ Namespace AppFramework.Theming
         <Category("")>
         <Description("")>
         <Browsable(True)>
-        Public Property gg() As Collections.ObjectModel.Collection(Of Theme)
+        Public Property List() As Collections.ObjectModel.Collection(Of Theme)
             Get
                 Return _Themes
             End Get

@@ -108,6 +108,9 @@ Namespace Forms.Controls
             End Get
             Set(ByVal value As ContentAlignment)
                 MyBase.TextAlign = value
+                ' Mono's Label constructor sets TextAlign (TopLeft) before this class's constructor
+                ' has made textFormat, whose defaults already match TopLeft.
+                If textFormat Is Nothing Then Return
 
                 ' Alignment is the horizontal position and LineAlignment the vertical one; for
                 ' example MiddleRight gives Far and Center.

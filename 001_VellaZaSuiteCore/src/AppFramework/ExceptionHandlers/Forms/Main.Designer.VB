@@ -5,7 +5,7 @@ Imports VellaZa.Suite.Metro.Forms.Controls
 
 Namespace AppFramework.ExceptionHandlers.Forms
 
-    <DesignerGenerated()> _
+    <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class Main
         Inherits VellaZa.Suite.Metro.Forms.MetroForm
 

@@ -12,6 +12,7 @@ Namespace AppFramework.ExceptionHandlers.Handlers
     ''' </summary>
     <System.Xml.Serialization.XmlType("VellaZa.Suite.Core.AppFramework.ExceptionHandlers.Handlers.MantisBT")>
     Friend Class MantisBT
+        Inherits Core
         Implements IHandler
 
 #Region " Fields "

@@ -57,7 +57,9 @@ Public Class Startup
     ' run.
     If App.State.ShouldExit Then Return
 
-    App.Settings.Application.EnablePlugins = ApplicationSettings.PluginModes.ScanInstantiateInitialize
+    ' App.Initialize scans and instantiates the plugins; Plugin.Handler.Initialize initialises them
+    ' once the host holds the main form.
+    App.Settings.Application.EnablePlugins = ApplicationSettings.PluginModes.ScanInstantiate
 
     App.Updates.Options = UpdateChecker.CheckOptions.EnableUpdates
     App.Updates.ApplicationId = APPLICATION_IDENTIFIER
@@ -84,7 +86,8 @@ Public Class Startup
     Core.Devices.Initialize()
 
     ' This blocks until the main form closes. The disposal calls below run only after that.
-    App.Run(Common.Forms.Main, RegisterFormOptions.Theming)
+    ' The main window's location is kept in System.jso, so later launches open where it was left.
+    App.Run(Common.Forms.Main, RegisterFormOptions.Theming Or RegisterFormOptions.MetricsLocation)
 
     Plugin.Handler.Dispose()
     App.Dispose()

@@ -30,6 +30,7 @@ Namespace AppFramework
 
 		Private mutex As Mutex
 		Private mutexIsOurs As Boolean
+		Private mutexFile As FileStream
 #End Region
 
 #Region "Events"
@@ -317,6 +318,20 @@ Namespace AppFramework
 				' first process gets mutexIsOurs = True. It is kept in a field so it stays held
 				' until Exit releases it.
 				mutex = New Mutex(True, AppId, mutexIsOurs)
+				' Mono sees a named mutex only inside its own process, so a lock on a file named by
+				' AppId in the user's application data folder is held as well. A second process
+				' cannot take it while the first runs; a folder that cannot be written leaves the
+				' decision to the mutex.
+				If mutexIsOurs Then
+					Try
+						Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData))
+						mutexFile = New FileStream(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), $"{AppId}.lock"), FileMode.OpenOrCreate, FileAccess.ReadWrite, FileShare.ReadWrite)
+						mutexFile.Lock(0, 1)
+					Catch ex As IOException When mutexFile IsNot Nothing
+						mutexIsOurs = False
+					Catch ex As Exception
+					End Try
+				End If
 				If Not mutexIsOurs Then _state = States.AlreadyRunning
 			End If
 			' The blocking checks assign State rather than combine flags, so a later check
@@ -462,12 +477,16 @@ Namespace AppFramework
 			Else
 				Settings.System = New Settings.SystemSettings(Me)
 			End If
+			' TrackStatistics is not stored, so the value set before this call (e.g. by "nostats")
+			' is carried over to the loaded statistics.
+			Dim trackStatistics As Boolean = _statistics.TrackStatistics
 			_statistics = VellaZa.Suite.Core.AppFramework.Settings.StatisticalSettings.Load(Locations.File.Statistics, Serializer)
 			If _statistics IsNot Nothing Then
 				_statistics._parent = Me
 			Else
 				_statistics = New Settings.StatisticalSettings(Me)
 			End If
+			_statistics.TrackStatistics = trackStatistics
 
 			If customSettingsType IsNot Nothing Then
 				Settings.Custom = VellaZa.Suite.Core.AppFramework.Settings.AppSettings.Load(Of T)(Me)
@@ -593,6 +612,7 @@ Namespace AppFramework
 					' Application.Restart, so the new instance can take it.
 					If mutex IsNot Nothing AndAlso mutexIsOurs Then
 						mutex.ReleaseMutex()
+						mutexFile?.Dispose()
 						mutexIsOurs = False
 					End If
 				Catch ex As Exception

@@ -19,6 +19,10 @@ Namespace AppFramework
 		Public Sub New(app As App)
 			_parent = app
 			_AdditionalData = New AdditionalExceptionData(_parent)
+			' The tracker's address and API token can be given on the command line, for example
+			' "submissionurl=http://127.0.0.1:8080/ submissiontoken=TOKEN".
+			_SubmissionUrl = app.Parameters.GetValue("submissionurl", _SubmissionUrl)
+			_SubmissionApiToken = app.Parameters.GetValue("submissiontoken", _SubmissionApiToken)
 		End Sub
 #End Region
 

@@ -273,7 +273,9 @@ Namespace AppFramework.ExceptionHandlers.Forms
         Private Sub cmdSubmitted_RestartApplication_Click(sender As Object, e As EventArgs) _
     Handles cmdSubmitted_RestartApplication.Click, cmdIntroductionForViewer_Restart.Click
             _ExitChoice = ExitChoices.RestartApplication
-            Handlers.Core.Parent.Restart()
+            ' The dialog closes first and the catcher restarts once ShowDialog returns: while this
+            ' modal dialog is open the main form is disabled, and Mono does not close a disabled form.
+            DialogResult = DialogResult.OK
         End Sub
 
         Private Sub cmdSubmitted_ExitApplication_Click(sender As Object, e As EventArgs) _

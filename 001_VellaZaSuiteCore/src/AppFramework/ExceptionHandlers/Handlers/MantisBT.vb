@@ -113,6 +113,7 @@ Namespace AppFramework.ExceptionHandlers.Handlers
             Using frm As New Forms.Main
                 BuildReport(frm.lvwReportDetails_Details)
                 frm.ShowDialog()
+                If frm.ExitChoice = Forms.Main.ExitChoices.RestartApplication Then Parent.Restart()
             End Using
 
         End Sub
@@ -135,6 +136,7 @@ Namespace AppFramework.ExceptionHandlers.Handlers
             Using frm As New Forms.Main
                 BuildReport(frm.lvwReportDetails_Details)
                 frm.ShowDialog()
+                If frm.ExitChoice = Forms.Main.ExitChoices.RestartApplication Then Parent.Restart()
             End Using
 
         End Sub
@@ -178,7 +180,7 @@ Namespace AppFramework.ExceptionHandlers.Handlers
             Try
                 projects = client.GetProjects()
             Catch ex As Net.WebException
-                Return (False, Nothing, String.Format("There was a problem contacting the submission server.{0}{1}This computer may not have internet access, a firewall may be blocking {2} from acessing the internet, or the submission server itself may be down.||    Website: http://tracker.example", vbCrLf, vbCrLf, Parent.Settings.Application.Name))
+                Return (False, Nothing, String.Format("There was a problem contacting the submission server.{0}{1}This computer may not have internet access, a firewall may be blocking {2} from acessing the internet, or the submission server itself may be down.||    Website: {3}", vbCrLf, vbCrLf, Parent.Settings.Application.Name, Parent.Exceptions.SubmissionUrl))
             Catch ex As Exception
                 Return (False, Nothing, String.Format("An unknown error ocurred while trying to submit the exception information.{0}{1}The error was: {2}", vbCrLf, vbCrLf, ex.Message))
             End Try
@@ -285,8 +287,9 @@ Namespace AppFramework.ExceptionHandlers.Handlers
             ' A call that returns no issue and throws nothing is still treated as a failure.
             If createdIssue Is Nothing Then Return (False, Nothing, "Couldn't seem to submit the report.")
 
-            ' The report link is built from the Id the server assigned to the created issue.
-            Return (True, String.Format("http://tracker.example/view.php?id={0}", createdIssue.Id.ToString()), Nothing)
+            ' The report link is built from the submission URL and the Id the server assigned to
+            ' the created issue.
+            Return (True, String.Format("{0}/view.php?id={1}", Parent.Exceptions.SubmissionUrl.TrimEnd("/"c), createdIssue.Id.ToString()), Nothing)
 
 
         End Function
@@ -679,14 +682,18 @@ Namespace AppFramework.ExceptionHandlers.Handlers
             End If
 
             ' battery information
-            If SystemInformation.PowerStatus.BatteryChargeStatus <> BatteryChargeStatus.NoSystemBattery Then
-                ' Battery details are written only when the system reports a battery.
-                sb.Append("* **Battery Status:** ")
-                sb.Append(SystemInformation.PowerStatus.BatteryChargeStatus.ToString)
-                sb.Append(" at `")
-                sb.Append(SystemInformation.PowerStatus.BatteryLifePercent.ToString)
-                sb.AppendLine("%`")
-            End If
+            ' Mono does not implement PowerStatus; the battery line is then left out.
+            Try
+                If SystemInformation.PowerStatus.BatteryChargeStatus <> BatteryChargeStatus.NoSystemBattery Then
+                    ' Battery details are written only when the system reports a battery.
+                    sb.Append("* **Battery Status:** ")
+                    sb.Append(SystemInformation.PowerStatus.BatteryChargeStatus.ToString)
+                    sb.Append(" at `")
+                    sb.Append(SystemInformation.PowerStatus.BatteryLifePercent.ToString)
+                    sb.AppendLine("%`")
+                End If
+            Catch ex As NotImplementedException
+            End Try
 
             ' screen orientation
             If SystemInformation.ScreenOrientation <> ScreenOrientation.Angle0 Then
@@ -1006,7 +1013,10 @@ Namespace AppFramework.ExceptionHandlers.Handlers
             If SystemInformation.BootMode <> BootMode.Normal Then BuildReport_AddItem(lvw, "System Information", "Boot Mode", SystemInformation.BootMode.ToString, ReportItems.System_BootMode)
 
             ' battery information
-            If SystemInformation.PowerStatus.BatteryChargeStatus <> BatteryChargeStatus.NoSystemBattery Then BuildReport_AddItem(lvw, "System Information", "Battery Status", String.Format("{0} at {1}%", SystemInformation.PowerStatus.BatteryChargeStatus.ToString, SystemInformation.PowerStatus.BatteryLifePercent.ToString), ReportItems.System_BatteryStatus)
+            Try
+                If SystemInformation.PowerStatus.BatteryChargeStatus <> BatteryChargeStatus.NoSystemBattery Then BuildReport_AddItem(lvw, "System Information", "Battery Status", String.Format("{0} at {1}%", SystemInformation.PowerStatus.BatteryChargeStatus.ToString, SystemInformation.PowerStatus.BatteryLifePercent.ToString), ReportItems.System_BatteryStatus)
+            Catch ex As NotImplementedException
+            End Try
 
             ' screen orientation
             If SystemInformation.ScreenOrientation <> ScreenOrientation.Angle0 Then BuildReport_AddItem(lvw, "System Information", "Screen Orientation", SystemInformation.ScreenOrientation.ToString, ReportItems.System_ScreenOrientation)

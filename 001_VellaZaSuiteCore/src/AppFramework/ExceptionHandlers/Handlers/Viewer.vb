@@ -22,6 +22,7 @@ Namespace AppFramework.ExceptionHandlers.Handlers
             Using form = New Main
                 MantisBT.BuildReport(form.lvwReportDetails_Details)
                 form.ShowDialog()
+                If form.ExitChoice = Main.ExitChoices.RestartApplication Then Core.Parent.Restart()
             End Using
         End Sub
 
@@ -42,6 +43,7 @@ Namespace AppFramework.ExceptionHandlers.Handlers
                 ' Blocks until the dialog closes; when e.IsTerminating is True, the process still
                 ' ends afterwards.
                 form.ShowDialog()
+                If form.ExitChoice = Main.ExitChoices.RestartApplication Then Core.Parent.Restart()
             End Using
         End Sub
     End Class

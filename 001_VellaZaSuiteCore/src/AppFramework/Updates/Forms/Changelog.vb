@@ -1,3 +1,5 @@
+Imports VellaZa.Suite.Core.ExtensionMethods
+
 Namespace AppFramework.Updates.Forms
 ''' <summary>
 ''' Shows the changelog of the version the update server offers.
@@ -12,7 +14,7 @@ Public Class Changelog
     End Sub
 
     Private Sub Changelog_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        Me.Text = String.Format("{0} {1}", Me.checkService.App.Settings.Application.Name, Me.checkService.ServerVersion)
+        Me.Text = String.Format("{0} {1}", Me.checkService.App.Settings.Application.Name, Me.checkService.ServerVersion.TrimZeroesToString)
         Me.TextDescription = "Changelog"
         Me.txtChangelog.Text = Me.checkService.Changelog.Replace(vbCrLf, vbLf).Replace(vbLf, vbCrLf)
     End Sub

@@ -130,7 +130,7 @@ Public Class MetroTests
     <Fact>
     Public Sub ColorRamp_BoundaryBounceStopsAfterPlayLimit()
         Using ramp As New ColorRamp(Color.Transparent, Color.FromArgb(40, 0, 255, 0), 4) With {
-            .AnimationMode = ColorRamp.AnimationModes.BoundaryBounce, .PlayLimit = 3, .AnimationInterval = 1}
+            .AnimationMode = ColorRamp.AnimationModes.BoundaryBounce, .PlayLimit = 2, .AnimationInterval = 1}
             Dim indexes As New List(Of Integer)
             AddHandler ramp.ColorChanging, Sub(sender, e) indexes.Add(e.RampIndex)
 

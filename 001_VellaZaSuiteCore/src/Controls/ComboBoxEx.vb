@@ -33,6 +33,8 @@ Namespace Global.VellaZa.Suite.Controls
             _items = New ComboBoxExItemCollection(Me)
             DrawMode = DrawMode.OwnerDrawVariable
             DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+            ' Mono sizes the drop-down list by ItemHeight, so it must match the measured items.
+            ItemHeight = MeasureItemHeight()
         End Sub
 
 #Region "Properties"
@@ -53,6 +55,7 @@ Namespace Global.VellaZa.Suite.Controls
             End Get
             Set(value As ComboBoxStyles)
                 _comboBoxStyle = value
+                ItemHeight = MeasureItemHeight()
                 RefreshItems()
             End Set
         End Property

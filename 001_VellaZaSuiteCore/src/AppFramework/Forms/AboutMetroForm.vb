@@ -87,7 +87,9 @@ Public Class AboutMetroForm
         Dim linkUrl = DirectCast(DirectCast(sender, MetroLinkLabel).Tag, String)
         If Not linkUrl.IsEmpty Then
             Try
-                System.Diagnostics.Process.Start(linkUrl)
+                ' Through the library's launcher, which reaches xdg-open where Mono's shell
+                ' execute of a URL does not.
+                If Not VellaZa.Suite.FileSystem.Shell.LaunchBrowser(linkUrl) Then Throw New ComponentModel.Win32Exception()
             Catch ex As Exception
                 MessageBox.Show($"There was a problem launching the system's default browser. Please enter the below URL into a browser to visit it.{vbNewLine}{vbNewLine}  Url: {linkUrl}", "View Website", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End Try

@@ -231,8 +231,13 @@ Public Partial Class MetroPanel
 
     Protected Overrides Sub OnPaintBackground(e As PaintEventArgs)
         ' The parent's background is drawn first, so transparent parts of the image show the
-        ' parent through.
-        ButtonRenderer.DrawParentBackground(e.Graphics, e.ClipRectangle, Me)
+        ' parent through. Without visual styles (Mono) DrawParentBackground draws nothing, so the
+        ' parent is asked to paint its background itself.
+        If VisualStyles.VisualStyleRenderer.IsSupported OrElse Parent Is Nothing Then
+            ButtonRenderer.DrawParentBackground(e.Graphics, e.ClipRectangle, Me)
+        Else
+            InvokePaintBackground(Parent, e)
+        End If
     End Sub
 
     Protected Overrides Sub OnPaint(e As PaintEventArgs)

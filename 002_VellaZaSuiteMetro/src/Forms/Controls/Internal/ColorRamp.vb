@@ -181,7 +181,7 @@ Namespace Forms.Controls.Internal
 
         ''' <summary>
         ''' Once plays the ramp a single time in the current Direction. BoundaryBounce turns round
-        ''' at either end, so the colour runs back and forth until PlayLimit passes have played.
+        ''' at either end, so the colour runs back and forth until it has turned round PlayLimit times.
         ''' </summary>
         Public Property AnimationMode() As AnimationModes
             Get
@@ -194,8 +194,8 @@ Namespace Forms.Controls.Internal
         Private _animationMode As AnimationModes = AnimationModes.Once
 
         ''' <summary>
-        ''' The number of passes BoundaryBounce plays before it stops at an end. 0 bounces until
-        ''' StopAnimation or FinishAnimation.
+        ''' The number of times BoundaryBounce turns round; it stops at the next end after that, so an
+        ''' even number ends where the ramp ends. 0 bounces until StopAnimation or FinishAnimation.
         ''' </summary>
         Public Property PlayLimit() As Integer
             Get
@@ -339,12 +339,12 @@ Namespace Forms.Controls.Internal
         End Sub
 
         Private Sub tmrAnimation_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmrAnimation.Tick
-            ' At an end, BoundaryBounce counts one pass and turns round, unless that was the last
-            ' pass; then the end checks below stop the timer there.
+            ' At an end, BoundaryBounce turns round and counts it, unless it has already turned
+            ' round PlayLimit times; then the end checks below stop the timer there.
             If Me._animationMode = AnimationModes.BoundaryBounce AndAlso Me._ramp.Count > 1 AndAlso
                 If(Me._direction = ColorRamp.Directions.Forwards, Me._rampIndex >= Me._ramp.Count - 1, Me._rampIndex = 0) Then
                 Me._playCount += 1
-                If Me._playLimit <= 0 OrElse Me._playCount < Me._playLimit Then
+                If Me._playLimit <= 0 OrElse Me._playCount <= Me._playLimit Then
                     Me._direction = If(Me._direction = ColorRamp.Directions.Forwards, ColorRamp.Directions.Backwards, ColorRamp.Directions.Forwards)
                 End If
             End If

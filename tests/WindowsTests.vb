@@ -227,6 +227,7 @@ Public Class WindowsTests
         Assert.True(File.Exists(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Changelog.txt")))
         Dim changelog = Path.Combine(Application.StartupPath, "Changelog.txt")
         PumpUntil(Function() File.Exists(launched) AndAlso File.ReadAllLines(launched).Length = 10)
+        ' Each launch is its own xdg-open process, so they may finish in any order.
         Assert.Equal({"http://publisher.example/xbox-device-status",
                       "http://software.author.example/?id=xboxdevicestatus&view=forum",
                       "http://tracker.author.example/view_all_bug_page.php",
@@ -236,7 +237,7 @@ Public Class WindowsTests
                       "https://twitter.com/ExampleAuthor",
                       "http://publisher.example/xbox-device-status",
                       changelog,
-                      "http://publisher.example/xbox-device-status/comparisons"}, File.ReadAllLines(launched))
+                      "http://publisher.example/xbox-device-status/comparisons"}.OrderBy(Function(l) l, StringComparer.Ordinal), File.ReadAllLines(launched).OrderBy(Function(l) l, StringComparer.Ordinal))
     End Sub
 
     <Fact>
@@ -254,7 +255,8 @@ Public Class WindowsTests
                                                End Function)
                                      w.Close()
                                  End Sub)
-                       Assert.Contains(highlights, Function(c) c.G = 255 AndAlso c.A > 0)
+                       ' The ramp samples a gradient, so its green end is near, not exactly, the highlight colour.
+                       Assert.Contains(highlights, Function(c) c.G > 240 AndAlso c.R < 30 AndAlso c.A > 30)
                    End Sub)
     End Sub
 

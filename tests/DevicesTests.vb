@@ -1,86 +1,57 @@
 Imports System.IO
 Imports System.Reflection
-Imports VellaZa.Suite.Core.AppFramework
-Imports VellaZa.Suite.Metro
 Imports XBDS
 Imports XBDS.Core
 Imports Xunit
 
 ''' <summary>
-''' The battery jobs (Core.Devices, the main window's display) through the controller stand-in
-''' (stubs/xinput), which answers from the state file these tests write. Needs a display and the
-''' stand-in's folder on LD_LIBRARY_PATH.
+''' The battery jobs (Core.Devices, the main window's display) in the running program, through the
+''' controller stand-in (stubs/xinput), which answers from the state file these tests write.
 ''' </summary>
 Public Class DevicesTests
-    Implements IDisposable
-
-    Private ReadOnly stateFile As String = Path.GetTempFileName()
-    Private ReadOnly oldSettings As Types.Settings = Startup.AppSettings
-    Private ReadOnly oldMain As Forms.Main = Common.Forms.Main
-    Private ReadOnly oldAccent As Color = MetroBackend.ActiveTheme.Colors.Accent
-
-    ''' <summary>
-    ''' What Startup.Main sets up before Core.Devices.Initialize: the App, default settings and the
-    ''' main form.
-    ''' </summary>
-    Public Sub New()
-        Environment.SetEnvironmentVariable("XBDS_XINPUT_STATE", stateFile)
-        If Startup.App Is Nothing Then GetType(Startup).GetProperty("_app", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, New App("XBox Device Status", "XBDS_TESTS", {"nomutex", "nostats"}))
-        GetType(Startup).GetField("_AppSettings", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, New Types.Settings())
-        Common.Forms._main = New Forms.Main()
-        Devices.Initialize()
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Common.Forms._main.Dispose()
-        Common.Forms._main = oldMain
-        GetType(Startup).GetField("_AppSettings", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, oldSettings)
-        MetroBackend.ActiveTheme.FinishAnimation()
-        MetroBackend.ActiveTheme.Colors.Accent = oldAccent
-        Environment.SetEnvironmentVariable("XBDS_XINPUT_STATE", Nothing)
-        File.Delete(stateFile)
-    End Sub
+    Inherits ProgramTests
 
     <Fact>
     Public Sub PadsAreNumberedAsPlayersSkippingEmptySlotsAndTheFirstIsShown()
-        File.WriteAllLines(stateFile, {"slot=0 battery=alkaline level=full", "slot=2 battery=nimh level=low headset=yes headset_battery=wired headset_level=full"})
+        RunProgram(Sub(main)
+                       File.WriteAllLines(padsFile, {"slot=0 battery=alkaline level=full", "slot=2 battery=nimh level=low headset=yes headset_battery=wired headset_level=full"})
+                       PressRefresh(main)
 
-        Devices.UpdateBatteries()
-
-        Assert.Equal({1, 0, 2, 0}, Devices.List.Values.Select(Function(d) If(d.IsGamepadValid, d.PlayerIndex, 0)))
-        Assert.Equal(Types.Device.BatteryTypes.NiMH, Devices.List(Devices.DeviceIndexes.Three).GamepadBatteryType)
-        Assert.Equal(Types.Device.BatteryTypes.Wired, Devices.List(Devices.DeviceIndexes.Three).HeadsetBatteryType)
-        Assert.False(Devices.List(Devices.DeviceIndexes.One).HasHeadset)
-        With Common.Forms.Main
-            Assert.Same(Devices.List(Devices.DeviceIndexes.One), .SelectedDevice)
-            Assert.Equal({"Gamepad", "Alkaline", "Full"}, {.labDevice_Type.Text, .labBattery_Type.Text, .labBattery_Level.Text})
-            Assert.Equal(Startup.AppSettings.Advanced.Colour_BatteryFull, .labBattery_Level.ForeColor)
-        End With
+                       Assert.Equal({1, 0, 2, 0}, Devices.List.Values.Select(Function(d) If(d.IsGamepadValid, d.PlayerIndex, 0)))
+                       Assert.Equal(Types.Device.BatteryTypes.NiMH, Devices.List(Devices.DeviceIndexes.Three).GamepadBatteryType)
+                       Assert.Equal(Types.Device.BatteryTypes.Wired, Devices.List(Devices.DeviceIndexes.Three).HeadsetBatteryType)
+                       Assert.False(Devices.List(Devices.DeviceIndexes.One).HasHeadset)
+                       Assert.Same(Devices.List(Devices.DeviceIndexes.One), main.SelectedDevice)
+                       Assert.Equal({"Gamepad", "Alkaline", "Full"}, {main.labDevice_Type.Text, main.labBattery_Type.Text, main.labBattery_Level.Text})
+                       Assert.Equal(Startup.AppSettings.Advanced.Colour_BatteryFull, main.labBattery_Level.ForeColor)
+                   End Sub)
     End Sub
 
     <Fact>
     Public Sub LevelChangeAndDisconnectShowOnTheNextRefresh()
-        File.WriteAllLines(stateFile, {"slot=0 battery=alkaline level=full", "slot=2 battery=nimh level=low"})
-        Devices.UpdateBatteries()
+        RunProgram(Sub(main)
+                       File.WriteAllLines(padsFile, {"slot=0 battery=alkaline level=full", "slot=2 battery=nimh level=low"})
+                       PressRefresh(main)
 
-        File.WriteAllLines(stateFile, {"slot=0 battery=alkaline level=empty", "slot=2 battery=nimh level=low"})
-        Devices.UpdateBatteries()
-        Assert.Equal("Empty", Common.Forms.Main.labBattery_Level.Text)
+                       File.WriteAllLines(padsFile, {"slot=0 battery=alkaline level=empty", "slot=2 battery=nimh level=low"})
+                       PressRefresh(main)
+                       Assert.Equal("Empty", main.labBattery_Level.Text)
 
-        ' The shown pad leaves: the next pad becomes player 1 and is shown.
-        File.WriteAllLines(stateFile, {"slot=2 battery=nimh level=low"})
-        Devices.UpdateBatteries()
-        Dim first = Devices.List(Devices.DeviceIndexes.One), third = Devices.List(Devices.DeviceIndexes.Three)
-        Assert.False(first.IsGamepadValid)
-        Assert.Equal(Types.Device.BatteryTypes.Disconnected, first.GamepadBatteryType)
-        Assert.Equal(1, third.PlayerIndex)
-        Assert.Same(third, Common.Forms.Main.SelectedDevice)
-        Assert.Equal({"Nickel–Metal Hydride", "Low"}, {Common.Forms.Main.labBattery_Type.Text, Common.Forms.Main.labBattery_Level.Text})
+                       ' The shown pad leaves: the next pad becomes player 1 and is shown.
+                       File.WriteAllLines(padsFile, {"slot=2 battery=nimh level=low"})
+                       PressRefresh(main)
+                       Dim first = Devices.List(Devices.DeviceIndexes.One), third = Devices.List(Devices.DeviceIndexes.Three)
+                       Assert.False(first.IsGamepadValid)
+                       Assert.Equal(Types.Device.BatteryTypes.Disconnected, first.GamepadBatteryType)
+                       Assert.Equal(1, third.PlayerIndex)
+                       Assert.Same(third, main.SelectedDevice)
+                       Assert.Equal({"Nickel–Metal Hydride", "Low"}, {main.labBattery_Type.Text, main.labBattery_Level.Text})
 
-        File.WriteAllText(stateFile, "")
-        Devices.UpdateBatteries()
-        Assert.Null(Common.Forms.Main.SelectedDevice)
-        Assert.Equal("- no device on this port -", Common.Forms.Main.labDevice_Type.Text)
+                       File.WriteAllText(padsFile, "")
+                       PressRefresh(main)
+                       Assert.Null(main.SelectedDevice)
+                       Assert.Equal("- no device on this port -", main.labDevice_Type.Text)
+                   End Sub)
     End Sub
 
     ''' <summary>
@@ -93,8 +64,8 @@ Public Class DevicesTests
         Dim info As New ProcessStartInfo("mono", $"""{Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "XBDS.exe")}"" nomutex") With {.UseShellExecute = False}
         info.EnvironmentVariables.Remove("LD_LIBRARY_PATH")
         info.EnvironmentVariables("HOME") = home
-        info.EnvironmentVariables("XBDS_XINPUT_STATE") = stateFile
-        File.WriteAllLines(stateFile, {"slot=0 battery=alkaline level=full"})
+        info.EnvironmentVariables("XBDS_XINPUT_STATE") = padsFile
+        File.WriteAllLines(padsFile, {"slot=0 battery=alkaline level=full"})
         Using program = Process.Start(info)
             Try
                 Dim found As Boolean, watch = Stopwatch.StartNew()
@@ -112,6 +83,13 @@ Public Class DevicesTests
                 If Directory.Exists(home) Then Directory.Delete(home, True)
             End Try
         End Using
+    End Sub
+
+    ''' <summary>
+    ''' The REFRESH button in the main window's caption (F5).
+    ''' </summary>
+    Private Shared Sub PressRefresh(main As Forms.Main)
+        DirectCast(GetType(Forms.Main).GetField("_refreshWindowButton", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(main), VellaZa.Suite.Metro.Forms.Controls.WindowButtons.TextButton).PerformClick()
     End Sub
 
 End Class

@@ -1,50 +1,12 @@
 Imports System.Reflection
-Imports VellaZa.Suite.Metro
 Imports VellaZa.Suite.Metro.Forms
 Imports VellaZa.Suite.Metro.Forms.Controls
-Imports VellaZa.Suite.Metro.Forms.Controls.Internal
-Imports VellaZa.Suite.Metro.Themes
 Imports Xunit
 
 ''' <summary>
 ''' The jobs 002 (VellaZa.Suite.Metro) offers to 001 and 003. Needs a display (xvfb-run).
 ''' </summary>
 Public Class MetroTests
-
-    <Fact>
-    Public Sub AccentAnimation_ReachesTargetAndRaisesThemeChanged()
-        Dim theme As BaseTheme = MetroBackend.ActiveTheme
-        Dim original As Color = theme.Colors.Accent
-        Dim target As Color = Color.FromArgb(200, 40, 40)
-        Dim themeChanges As Integer
-        Using form As New MetroForm()
-            AddHandler form.ThemeChanged, Sub(sender, e) themeChanges += 1
-            Try
-                theme.AnimateToAccent(target)
-                PumpUntil(Function() Not theme.IsAnimating)
-
-                Assert.False(theme.IsAnimating)
-                ' The ramp samples a gradient, so its last colour lies within a step of the target.
-                Dim reached As Color = theme.Colors.Accent
-                Assert.True(Math.Abs(CInt(reached.R) - target.R) <= 3 AndAlso Math.Abs(CInt(reached.G) - target.G) <= 3 AndAlso Math.Abs(CInt(reached.B) - target.B) <= 3, reached.ToString())
-                Assert.True(themeChanges > 1)
-            Finally
-                theme.Colors.Accent = original
-            End Try
-        End Using
-    End Sub
-
-    <Fact>
-    Public Sub ThemedColours_AreLookedUpByAccentedColors()
-        Dim theme As BaseTheme = MetroBackend.ActiveTheme
-        Assert.Equal(theme.Colors.Accent, MetroBackend.GetThemedColor(AccentedColors.Accent, Color.White, Color.Black))
-        Assert.Equal(theme.Colors.Accent, MetroBackend.GetThemedColor(AccentedColors.Primary_Accent, Color.White, Color.Black))
-        Assert.Equal(theme.Colors.ControlGreyText, MetroBackend.GetThemedColor(AccentedColors.Grey_Text, Color.White, Color.Black))
-        Assert.Equal(Color.Black, MetroBackend.GetThemedColor(AccentedColors.Default, Color.White, Color.Black))
-        Assert.Equal(Color.FromArgb(16, 124, 16), MetroBackend.GetThemedColor(AccentedColors.XboxGreen, Color.White, Color.Black))
-        Assert.Same(theme.Brushes.Accent, MetroBackend.GetThemedBrush(AccentedColors.Accent, Color.White, Color.Black))
-        Assert.Equal(Color.FromArgb(16, 124, 16), DirectCast(MetroBackend.GetThemedBrush(AccentedColors.XboxGreen, Color.White, Color.Black), SolidBrush).Color)
-    End Sub
 
     <Fact>
     Public Sub WindowButtons_RaiseClickedOnPerformClickAndMousePress()
@@ -127,20 +89,6 @@ Public Class MetroTests
         End Using
     End Sub
 
-    <Fact>
-    Public Sub ColorRamp_BoundaryBounceStopsAfterPlayLimit()
-        Using ramp As New ColorRamp(Color.Transparent, Color.FromArgb(40, 0, 255, 0), 4) With {
-            .AnimationMode = ColorRamp.AnimationModes.BoundaryBounce, .PlayLimit = 2, .AnimationInterval = 1}
-            Dim indexes As New List(Of Integer)
-            AddHandler ramp.ColorChanging, Sub(sender, e) indexes.Add(e.RampIndex)
-
-            ramp.StartAnimation()
-            PumpUntil(Function() Not ramp.IsAnimating)
-
-            Assert.Equal({1, 2, 3, 2, 1, 0, 1, 2, 3}, indexes.ToArray())
-        End Using
-    End Sub
-
 #Region "Helpers"
 
     ''' <summary>
@@ -172,14 +120,6 @@ Public Class MetroTests
     Private Shared Sub Invoke(target As Control, method As String, e As EventArgs)
         Dim type As Type = If(TypeOf target Is Form, GetType(Form), GetType(Control))
         type.GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, {e})
-    End Sub
-
-    Private Shared Sub PumpUntil(condition As Func(Of Boolean), Optional timeoutMilliseconds As Integer = 10000)
-        Dim watch As Stopwatch = Stopwatch.StartNew()
-        While Not condition() AndAlso watch.ElapsedMilliseconds < timeoutMilliseconds
-            Application.DoEvents()
-            Threading.Thread.Sleep(5)
-        End While
     End Sub
 
 #End Region

@@ -17,13 +17,24 @@ Public Class UpdateTests
 
             UiThread.RunUntilDone(Function() app.Updates.Check()).Wait()
 
-            Assert.NotNull(UpdateChecker.UpdateForm)
+            Dim popUp = UpdateChecker.UpdateForm
+            Assert.NotNull(popUp)
             Assert.Equal(New Version(99, 1), app.Updates.ServerVersion)
-            Using changelog As New Updates.Forms.Changelog(app.Updates)
-                changelog.Show()
-                Assert.Equal("Pads show their battery level in the tray.", changelog.txtChangelog.Text)
+            ' A click on the pop-up closes it and shows the changelog as a dialog.
+            Dim shown As String = Nothing
+            Using timer As New Timer With {.Interval = 50}
+                AddHandler timer.Tick, Sub()
+                                           Dim changelog = Application.OpenForms.OfType(Of Updates.Forms.Changelog).FirstOrDefault(Function(f) f.Visible)
+                                           If changelog Is Nothing Then Return
+                                           timer.Stop()
+                                           shown = changelog.txtChangelog.Text
+                                           changelog.Close()
+                                       End Sub
+                timer.Start()
+                GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(popUp.labBody, {EventArgs.Empty})
             End Using
-            UpdateChecker.UpdateForm.Close()
+            Assert.Equal("Pads show their battery level in the tray.", shown)
+            Assert.Null(UpdateChecker.UpdateForm)
         End Using
     End Sub
 

@@ -19,11 +19,6 @@ Namespace System.Speech.Synthesis
         Implements IDisposable
 
 #Region " Fields "
-        ''' <summary>
-        ''' The environment variable naming the folder that receives one WAV file per text.
-        ''' </summary>
-        Public Const WavFolderVariable As String = "XBDS_SPEECH_WAV_DIR"
-
         Private ReadOnly _lock As New Object
         ''' <summary>
         ''' The texts are spoken one after another by chaining each onto the previous one.
@@ -87,7 +82,7 @@ Namespace System.Speech.Synthesis
 #Region " Private Methods "
         Private Sub Speak(text As String, generation As Integer)
             Dim arguments As String = "--stdin"
-            Dim folder As String = Environment.GetEnvironmentVariable(WavFolderVariable)
+            Dim folder As String = Environment.GetEnvironmentVariable("XBDS_SPEECH_WAV_DIR")
             If Not String.IsNullOrEmpty(folder) Then
                 Directory.CreateDirectory(folder)
                 Dim file As String = Path.Combine(folder, $"speech-{Date.Now:yyyyMMdd-HHmmss-fff}-{Interlocked.Increment(_fileCounter)}.wav")

@@ -5,7 +5,7 @@
 '   GET  /view.php?id=N        the stored issue as plain text
 ' The two REST calls need the token in the Authorization header. Each issue received is kept in memory and
 ' appended as one line of JSON to the data file.
-' Usage: mono Tracker.exe --port N --token TOKEN --data FILE (--project NAME)... [--projects-file FILE]
+' Usage: mono Tracker.exe --port N --token TOKEN --data FILE (--project NAME)...
 Imports System.IO
 Imports System.Net
 Imports Newtonsoft.Json
@@ -29,7 +29,6 @@ Module Program
                 Case "--token" : _token = args(i + 1)
                 Case "--data" : _dataFile = args(i + 1)
                 Case "--project" : names.Add(args(i + 1))
-                Case "--projects-file" : names.AddRange(File.ReadAllLines(args(i + 1)).Where(Function(l) l.Trim() <> ""))
                 Case Else : Return Usage($"unknown option {args(i)}")
             End Select
         Next
@@ -63,7 +62,7 @@ Module Program
 
     Private Function Usage(message As String) As Integer
         If message <> "" Then Console.Error.WriteLine(message)
-        Console.Error.WriteLine("usage: mono Tracker.exe --port N --token TOKEN --data FILE (--project NAME)... [--projects-file FILE]")
+        Console.Error.WriteLine("usage: mono Tracker.exe --port N --token TOKEN --data FILE (--project NAME)...")
         Return 2
     End Function
 

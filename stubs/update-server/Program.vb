@@ -2,8 +2,7 @@
 ' Listens on 127.0.0.1 only and answers
 '   GET /{applicationId}/latest   200 {"ApplicationId":"...","Version":"1.2.3.4","Changelog":"..."}, 404 for an unknown id
 ' from a JSON file re-read on every request, so a tester chooses the answer by editing it. The file holds
-' either one object whose ApplicationId must match, or an object with one member per application id, such as
-'   {"xboxdevicestatus": {"Version": "1.2.3.4", "Changelog": "..."}}
+' one object whose ApplicationId must match.
 ' Usage: mono UpdateServer.exe --port N --file FILE
 Imports System.IO
 Imports System.Net
@@ -71,10 +70,7 @@ Module Program
     ''' Application ids match ignoring case.
     ''' </summary>
     Private Function Find(data As JObject, applicationId As String) As JObject
-        If data("ApplicationId") IsNot Nothing Then
-            Return If(String.Equals(CStr(data("ApplicationId")), applicationId, StringComparison.OrdinalIgnoreCase), data, Nothing)
-        End If
-        Return TryCast(data.GetValue(applicationId, StringComparison.OrdinalIgnoreCase), JObject)
+        Return If(String.Equals(CStr(data("ApplicationId")), applicationId, StringComparison.OrdinalIgnoreCase), data, Nothing)
     End Function
 
     Private Sub Answer(context As HttpListenerContext, status As Integer, json As JObject)

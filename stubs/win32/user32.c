@@ -22,26 +22,6 @@ int ReleaseCapture(void)
     return 1;
 }
 
-/* 002 Utility.Win32.User32: no Win32 window data here; 0 for every index. */
-int32_t GetWindowLongA(void *hWnd, int32_t nIndex)
-{
-    (void)hWnd; (void)nIndex;
-    return 0;
-}
-
-/* Returns the previous value, which GetWindowLongA always reports as 0. */
-int32_t SetWindowLongA(void *hWnd, int32_t nIndex, intptr_t dwNewLong)
-{
-    (void)hWnd; (void)nIndex; (void)dwNewLong;
-    return 0;
-}
-
-int SetWindowPos(void *hWnd, void *hWndInsertAfter, int X, int Y, int cx, int cy, uint32_t uFlags)
-{
-    (void)hWnd; (void)hWndInsertAfter; (void)X; (void)Y; (void)cx; (void)cy; (void)uFlags;
-    return 1;
-}
-
 /* 001 UserIdle: the last input is the time of the call (milliseconds since boot, the clock of
  * Environment.TickCount under Mono), so the user is never idle. */
 int GetLastInputInfo(LASTINPUTINFO *plii)

@@ -701,35 +701,9 @@ Namespace Global.VellaZa.Suite.Controls
         End Class
 
         ''' <summary>
-        ''' Edits a BordersFlag value with a check box per side.
+        ''' The designer's editor for Borders, named by its Editor attribute.
         ''' </summary>
         Public Class GradientPanelBordersEditor : Inherits UITypeEditor
-
-            Private Shared ReadOnly Sides As BordersFlag() = {BordersFlag.Left, BordersFlag.Top, BordersFlag.Right, BordersFlag.Bottom}
-
-            Public Overrides Function GetEditStyle(context As ITypeDescriptorContext) As UITypeEditorEditStyle
-                Return UITypeEditorEditStyle.DropDown
-            End Function
-
-            Public Overrides Function EditValue(context As ITypeDescriptorContext, provider As IServiceProvider, value As Object) As Object
-                Dim service = TryCast(provider?.GetService(GetType(IWindowsFormsEditorService)), IWindowsFormsEditorService)
-                If service Is Nothing Then Return value
-
-                Dim current As BordersFlag = If(value Is Nothing, BordersFlag.None, CType(value, BordersFlag))
-                Using list As New CheckedListBox With {.CheckOnClick = True, .BorderStyle = System.Windows.Forms.BorderStyle.None}
-                    For Each side As BordersFlag In Sides
-                        list.Items.Add(side, (current And side) = side)
-                    Next
-                    list.Height = list.ItemHeight * Sides.Length + 4
-                    service.DropDownControl(list)
-
-                    Dim result As BordersFlag = BordersFlag.None
-                    For Each side As BordersFlag In list.CheckedItems
-                        result = result Or side
-                    Next
-                    Return result
-                End Using
-            End Function
         End Class
 #End Region
 

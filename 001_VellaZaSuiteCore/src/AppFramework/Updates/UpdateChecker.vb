@@ -41,7 +41,7 @@ Namespace AppFramework.Updates
 		Public Property Options As CheckOptions = CheckOptions.None
 		Public Property ApplicationId As String = ""
 		Public Property DownloadedFileName As String = ""
-		Public Property ServerUrl As String = ""
+		Private ReadOnly Property ServerUrl As String = ""
 
 		''' <summary>
 		''' The version and changelog of the last answer from the server.

@@ -108,7 +108,7 @@ Public MustInherit Class ProgramTests
     ''' Does open, which shows a window (a modal one need not return until it closes), and hands the
     ''' window to act once it is visible. Returns the window.
     ''' </summary>
-    Protected Shared Function WhenShown(open As Action, act As Action(Of Form)) As Form
+    Friend Shared Function WhenShown(open As Action, act As Action(Of Form)) As Form
         Dim known = Application.OpenForms.Cast(Of Form).ToList()
         Dim shown As Form = Nothing, failure As Exception = Nothing
         Using timer As New Timer With {.Interval = 50}
@@ -140,7 +140,7 @@ Public MustInherit Class ProgramTests
         End While
     End Sub
 
-    Protected Shared Sub Invoke(target As Control, method As String, e As EventArgs)
+    Friend Shared Sub Invoke(target As Control, method As String, e As EventArgs)
         Dim found As MethodInfo = Nothing, type = target.GetType()
         While found Is Nothing
             found = type.GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.DeclaredOnly)

@@ -21,19 +21,11 @@ Public Class UpdateTests
             Assert.NotNull(popUp)
             Assert.Equal(New Version(99, 1), app.Updates.ServerVersion)
             ' A click on the pop-up closes it and shows the changelog as a dialog.
-            Dim shown As String = Nothing
-            Using timer As New Timer With {.Interval = 50}
-                AddHandler timer.Tick, Sub()
-                                           Dim changelog = Application.OpenForms.OfType(Of Updates.Forms.Changelog).FirstOrDefault(Function(f) f.Visible)
-                                           If changelog Is Nothing Then Return
-                                           timer.Stop()
-                                           shown = changelog.txtChangelog.Text
-                                           changelog.Close()
-                                       End Sub
-                timer.Start()
-                GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(popUp.labBody, {EventArgs.Empty})
-            End Using
-            Assert.Equal("Pads show their battery level in the tray.", shown)
+            ProgramTests.WhenShown(Sub() ProgramTests.Invoke(popUp.labBody, "OnClick", EventArgs.Empty),
+                                   Sub(w)
+                                       Assert.Equal("Pads show their battery level in the tray.", DirectCast(w, Updates.Forms.Changelog).txtChangelog.Text)
+                                       w.Close()
+                                   End Sub)
             Assert.Null(UpdateChecker.UpdateForm)
         End Using
     End Sub

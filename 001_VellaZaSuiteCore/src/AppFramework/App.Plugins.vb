@@ -224,6 +224,12 @@ Namespace AppFramework
 								_parent.Logging._hasStartupErrors = True
 							Catch ex As Exception
 							End Try
+							' LoadJson answers Nothing for a file it cannot read; that file is then left as it is.
+							If p._settings Is Nothing AndAlso IO.File.Exists(p._settingsFilename) Then
+								_parent.Logging.Add(String.Format("Error loading settings for plugin {0} ({1}).", p.Name, IO.Path.GetFileName(p._settingsFilename)), Logging.Levels.Warning, "Plugins")
+								_parent.Logging._hasStartupErrors = True
+								p._settingsFilename = ""
+							End If
 						End If
 
 						'Force default settings if necessary.
@@ -291,7 +297,7 @@ Namespace AppFramework
 
 		Friend Sub NotifyOfShutdown()
 			For Each plug In _list
-				plug.IPlugin.ShuttingDown(_parent, EventArgs.Empty)
+				If plug.IPlugin IsNot Nothing Then plug.IPlugin.ShuttingDown(_parent, EventArgs.Empty)
 			Next
 		End Sub
 
@@ -328,10 +334,12 @@ Namespace AppFramework
 			Dim destination As String
 			For Each uf As Updates.File In db.Files
 				If Not uf.Enabled OrElse uf.Name.IsEmpty OrElse uf.Destination.IsEmpty Then Continue For
-				destination = InjectDestCodes(uf.Destination)
+				Dim dests As String() = uf.Destination.Split("|"c)
+				For i As Integer = 0 To dests.Length - 1
+				destination = InjectDestCodes(dests(i))
 				If Not uf.Extract Then
 					If Not uf.RequiresPrevious OrElse FileSystem.IO.File.Exists(destination).Item1 Then
-						If Not FileSystem.IO.File.Move(IO.Path.Combine(_parent.Locations.Path.UpdatesTemp, uf.Name), destination) Then
+						If Not CopyOrMove(IO.Path.Combine(_parent.Locations.Path.UpdatesTemp, uf.Name), destination, i < dests.Length - 1) Then
 							_parent.AddLogEntryIfEnabled(String.Format("Error moving '{0}' to {1}.", uf.Name, destination), Logging.Levels.Fatal, "Plugin")
 							success = False
 						End If
@@ -346,9 +354,20 @@ Namespace AppFramework
 						success = False
 					End If
 				End If
+				Next
 			Next
 			If success Then FileSystem.IO.File.Delete(dbFile)
 			Return success
+		End Function
+
+		Private Shared Function CopyOrMove(ByVal source As String, ByVal target As String, ByVal copy As Boolean) As Boolean
+			If Not copy Then Return FileSystem.IO.File.Move(source, target)
+			Try
+				IO.File.Copy(source, target, True)
+				Return True
+			Catch ex As Exception
+				Return False
+			End Try
 		End Function
 
 		Private Function AreChecksumsOk(ByVal db As Updates.Database) As Boolean
@@ -369,6 +388,7 @@ Namespace AppFramework
 		Private Function ArePathsWriteable(ByVal db As Updates.Database) As Boolean
 			If _parent.NeverSaveAnything Then Return False
 			For Each uf As Updates.File In db.Files
+				If Not uf.Enabled OrElse uf.Destination.IsEmpty Then Continue For
 				For Each dest As String In uf.Destination.Split("|"c)
 					Dim path As String = IO.Path.GetDirectoryName(InjectDestCodes(dest))
 					FileSystem.IO.Directory.Create(path)

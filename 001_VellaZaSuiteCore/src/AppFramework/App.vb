@@ -381,7 +381,7 @@ Namespace AppFramework
 			End Get
 		End Property
 		<CategoryAttribute(""),
-		DefaultValueAttribute(GetType(States), "Uninitalised"),
+		DefaultValueAttribute(GetType(States), "Uninitialised"),
 		DescriptionAttribute(""),
 		Browsable(True)>
 		<Xml.Serialization.XmlIgnore()>
@@ -679,7 +679,7 @@ Namespace AppFramework
 		Friend Sub SetupPaths(Optional isPortableModeChange As Boolean = False)
 			' Portable mode is on when a "portable" or "local" parameter is given, or when a file
 			' named "portable" sits beside the executable.
-			_isPortable = (Parameters.Contains("portable") OrElse Parameters.Contains("local") OrElse Locations.File.Portable.ExistsOnDisk().Item1)
+			If Not isPortableModeChange Then _isPortable = (Parameters.Contains("portable") OrElse Parameters.Contains("local") OrElse Locations.File.Portable.ExistsOnDisk().Item1)
 			If Not isPortableModeChange AndAlso _isPortable Then AddLogEntryIfEnabled("Portable mode is enabled.", Logging.Levels.Debug, "Startup")
 
 			' The name is made filesystem-legal here even when an override name was given in the
@@ -722,7 +722,7 @@ Namespace AppFramework
 			Locations.File._log = Path.Combine(Locations.Path.Logs, logFilename)
 
 			' The default profile name is only applied when none has been set.
-			If Locations.File.PGO.IsEmpty Then Locations.File.PGO = $"{prepend}Default.pgo"
+			If Locations.File.PGO.IsEmpty Then Locations.File.PGO = "Default.pgo"
 
 			Dim toolsPath As String = Path.Combine(Locations.Path.Application, "Tools")
 			' The archiver is only set when Tools\7z.exe exists. PerformRestores passes it to the
@@ -1184,17 +1184,18 @@ Namespace AppFramework
 						RemoveHandler Application.ApplicationExit, AddressOf Application_Exit
 						RemoveHandler NetworkChange.NetworkAddressChanged, AddressOf Application_NetworkAddressChanged
 						RemoveHandler NetworkChange.NetworkAvailabilityChanged, AddressOf Application_NetworkAvailabilityChanged
-						' This mirrors the condition under which the constructor added the
-						' handler.
-						If Parameters.DoesNotContain("noassemblyresolves") Then RemoveHandler AppDomain.CurrentDomain.AssemblyResolve, AddressOf AppDomain_AssemblyResolve
-						If userIdleComponent IsNot Nothing Then
-							userIdleComponent.Enabled = False
-							userIdleComponent.Dispose()
-						End If
-						Me.Systray.Dispose()
-						If mutex IsNot Nothing Then mutex.Dispose()
 						eventsEnabled = False
 					End If
+					' This mirrors the condition under which the constructor added the
+					' handler.
+					If Parameters.DoesNotContain("noassemblyresolves") Then RemoveHandler AppDomain.CurrentDomain.AssemblyResolve, AddressOf AppDomain_AssemblyResolve
+					If userIdleComponent IsNot Nothing Then
+						userIdleComponent.Enabled = False
+						userIdleComponent.Dispose()
+					End If
+					Me.Systray.Dispose()
+					If mutex IsNot Nothing Then mutex.Dispose()
+					mutexFile?.Dispose()
 					If tmrStartupTasks IsNot Nothing Then tmrStartupTasks.Stop()
 				End If
 			End If

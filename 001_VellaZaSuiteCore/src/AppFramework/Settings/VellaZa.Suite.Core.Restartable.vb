@@ -479,6 +479,7 @@ Namespace AppFramework.Settings
 
             ' SetupPaths runs only after a successful copy, so the path fields keep their old
             ' values on every failure return.
+            If createPortableFileFlag Then _parent._isPortable = True
             _parent.SetupPaths(True)
 
             Return FileResults.OK
@@ -521,6 +522,7 @@ Namespace AppFramework.Settings
             ' The outcome of removing the source folder is not checked. OK is returned and
             ' SetupPaths runs whatever that outcome is.
             _Path._applicationData.DeleteDirectoryFromDisk(True, False)
+            _parent._isPortable = _parent.Parameters.Contains("portable") OrElse _parent.Parameters.Contains("local")
             _parent.SetupPaths(True)
 
             Return FileResults.OK

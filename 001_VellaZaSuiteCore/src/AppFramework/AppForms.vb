@@ -295,8 +295,8 @@ Namespace AppFramework
 			''' instead of reading the Metrics flags.
 			''' </summary>
 			Auto = 65536
-			MetricsAll = 39
-			All = 63
+			MetricsAll = 7
+			All = 127
 			''' <summary>
 			''' Asked for by forms that are toggled open and shut. Register keeps these with the form
 			''' and does not act on them.

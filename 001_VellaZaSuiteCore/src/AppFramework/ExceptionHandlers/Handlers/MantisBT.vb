@@ -328,12 +328,14 @@ Namespace AppFramework.ExceptionHandlers.Handlers
                 sb.AppendLine()
 
                 sb.AppendLine("##### TARGET SITE #####")
-                sb.Append("* **Name**: ")
-                sb.AppendLine(ex.TargetSite.Name.ToEscapedMarkdown)
-                sb.Append("* **MemberType**: ")
-                sb.AppendLine(ex.TargetSite.MemberType.ToString.ToEscapedMarkdown)
-                sb.Append("* **Module**: ")
-                sb.AppendLine(ex.TargetSite.Module.Name.ToEscapedMarkdown)
+                If ex.TargetSite IsNot Nothing Then
+                    sb.Append("* **Name**: ")
+                    sb.AppendLine(ex.TargetSite.Name.ToEscapedMarkdown)
+                    sb.Append("* **MemberType**: ")
+                    sb.AppendLine(ex.TargetSite.MemberType.ToString.ToEscapedMarkdown)
+                    sb.Append("* **Module**: ")
+                    sb.AppendLine(ex.TargetSite.Module.Name.ToEscapedMarkdown)
+                End If
                 sb.AppendLine()
 
                 ' Exception.Data is an arbitrary dictionary, so enumeration is wrapped in Try. On
@@ -365,7 +367,7 @@ Namespace AppFramework.ExceptionHandlers.Handlers
 
                 sb.AppendLine("##### STACKTRACE #####")
                 ' Each stack frame line becomes its own bullet.
-                sb.AppendLine(ex.StackTrace.ToEscapedMarkdown.PrefixEachLine("* "))
+                If ex.StackTrace IsNot Nothing Then sb.AppendLine(ex.StackTrace.ToEscapedMarkdown.PrefixEachLine("* "))
 
 
                 ex = ex.InnerException
@@ -396,13 +398,13 @@ Namespace AppFramework.ExceptionHandlers.Handlers
             ' running time
             sb.Append("* **Uptime**: ")
             ' Days, hours and minutes appear only when above zero. Example: 1 h 0 min 5 s gives "1
-            ' hour(s), 5 seconds". A seconds component of 0 prints "- immediate crash -" in place
-            ' of seconds.
+            ' hour(s), 5 seconds". A total uptime under one second prints "- immediate crash -" in
+            ' place of seconds.
             sb.AppendLine(
                 If(AppRunningTime.Days > 0, AppRunningTime.Days.ToString("0") & " day(s), ", "") &
     If(AppRunningTime.Hours > 0, AppRunningTime.Hours.ToString("0") & " hour(s), ", "") &
     If(AppRunningTime.Minutes > 0, AppRunningTime.Minutes.ToString("0") & " minutes(s), ", "") &
-    If(AppRunningTime.Seconds <= 0, "- immediate crash -", AppRunningTime.Seconds.ToString("0") & " seconds"))
+    If(AppRunningTime.TotalSeconds < 1, "- immediate crash -", AppRunningTime.Seconds.ToString("0") & " seconds"))
 
             ' build the command line
             Dim args As String = ""
@@ -909,7 +911,7 @@ Namespace AppFramework.ExceptionHandlers.Handlers
                 If(AppRunningTime.Days > 0, AppRunningTime.Days.ToString("0") & " day(s), ", "") &
     If(AppRunningTime.Hours > 0, AppRunningTime.Hours.ToString("0") & " hour(s), ", "") &
     If(AppRunningTime.Minutes > 0, AppRunningTime.Minutes.ToString("0") & " minutes(s), ", "") &
-    If(AppRunningTime.Seconds <= 0, "- immediate crash -", AppRunningTime.Seconds.ToString("0") & " seconds"),
+    If(AppRunningTime.TotalSeconds < 1, "- immediate crash -", AppRunningTime.Seconds.ToString("0") & " seconds"),
                 ReportItems.Application_Uptime)
 
             ' build the command line
@@ -1099,7 +1101,9 @@ Namespace AppFramework.ExceptionHandlers.Handlers
                         If v = "v4" Then
                             Dim v4Versions As String()
                             Try
-                                v4Versions = netKey.OpenSubKey(v).GetSubKeyNames
+                                Using v4Key As Microsoft.Win32.RegistryKey = netKey.OpenSubKey(v)
+                                    v4Versions = v4Key.GetSubKeyNames
+                                End Using
                             Catch ex As Exception
                                 Continue For
                             End Try

@@ -70,7 +70,7 @@ Namespace AppFramework
 		<Category("")>
 		<Description("")>
 		<Browsable(True)>
-		<DefaultValue(True)>
+		<DefaultValue(False)>
 		Public Property AllowScreenshot As Boolean
 			Get
 				Return _AllowScreenshot
@@ -94,7 +94,7 @@ Namespace AppFramework
 		<Category("")>
 		<Description("")>
 		<Browsable(True)>
-		<DefaultValue("")>
+		<DefaultValue("http://tracker.example/")>
 		Public Property SubmissionUrl As String
 			Get
 				Return _SubmissionUrl
@@ -108,7 +108,7 @@ Namespace AppFramework
 		<Category("")>
 		<Description("")>
 		<Browsable(True)>
-		<DefaultValue("")>
+		<DefaultValue("YOUR_MANTIS_API_TOKEN")>
 		Public Property SubmissionApiToken As String
 			Get
 				Return _SubmissionApiToken
@@ -236,10 +236,13 @@ Namespace AppFramework
 				<Description("")>
 				<Browsable(True)>
 				<DefaultValue("")>
-				Public ReadOnly Property Name As String
+				Public Property Name As String
 					Get
 						Return _Name
 					End Get
+					Set
+						_Name = Value
+					End Set
 				End Property
 
 				Private _Value As String
@@ -247,10 +250,13 @@ Namespace AppFramework
 				<Description("")>
 				<Browsable(True)>
 				<DefaultValue("")>
-				Public ReadOnly Property Value As String
+				Public Property Value As String
 					Get
 						Return _Value
 					End Get
+					Set
+						_Value = Value
+					End Set
 				End Property
 
 				Public Overrides Function ToString() As String

@@ -43,7 +43,7 @@ Public Class AboutMetroForm
         ' A release date in 2000 or earlier hides both release labels, so an unset date is not
         ' shown.
         Me.labReleased.Visible = Me.App.Settings.About.ReleaseDate.Year > 2000
-        Me.labReleased_Value.Visible = Me.labReleased.Visible
+        Me.labReleased_Value.Visible = Me.App.Settings.About.ReleaseDate.Year > 2000
         Me.labReleased_Value.Text = Me.App.Settings.About.ReleaseDate.ToReadableDate
 
         Me.labTarget_Value.Text = "AnyCPU"
@@ -132,8 +132,9 @@ Public Class AboutMetroForm
             Me.ToolTip.SetToolTip(linkLabel, link.ToolTip)
         End If
         ' A link needs both text and a URL to appear, so a URL without text stays hidden.
-        linkLabel.Visible = (link IsNot Nothing AndAlso link.Text.IsNotEmpty AndAlso link.Url.IsNotEmpty)
-        Return linkLabel.Visible
+        Dim isShown As Boolean = (link IsNot Nothing AndAlso link.Text.IsNotEmpty AndAlso link.Url.IsNotEmpty)
+        linkLabel.Visible = isShown
+        Return isShown
     End Function
 End Class
 End Namespace

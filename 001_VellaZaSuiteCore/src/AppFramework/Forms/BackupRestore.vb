@@ -151,6 +151,12 @@ Public Class BackupRestore
     ''' This pairs with AddFormDragger in Load.
     ''' </summary>
     Private Sub BackupRestoreMetroForm_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
+        ' Keep the form open while a worker thread still uses it, unless a restart was requested
+        If threadPerform IsNot Nothing AndAlso threadPerform.IsAlive AndAlso _backupRestoreResult <> BackupRestoreResults.RestartRequired Then
+            e.Cancel = True
+            Exit Sub
+        End If
+
         ' Remove dragging ability
         RemoveFormDragger(graBottom)
     End Sub
@@ -179,8 +185,8 @@ Public Class BackupRestore
     End Sub
 
     Private Sub txtFile_TextChanged(sender As Object, e As EventArgs) Handles txtFile.TextChanged
-        ' OK is enabled only when at least one location is checked and the path is not empty.
-        cmdOkay.Enabled = (lvwItems.CheckedItems.Count > 0) AndAlso (txtFile.TextLength > 0)
+        ' OK is enabled only when the path is not empty and, for a backup, at least one location is checked.
+        cmdOkay.Enabled = (radRestore.Checked OrElse lvwItems.CheckedItems.Count > 0) AndAlso (txtFile.TextLength > 0)
     End Sub
 
     Private Sub cmdFile_Click(sender As Object, e As EventArgs) Handles cmdFile.Click
@@ -237,6 +243,11 @@ Public Class BackupRestore
             ' starts.
             archiverAvailable = DetectArchiverExecutable()
             If Not archiverAvailable Then Exit Sub
+
+            radRestore.Enabled = True
+            radBackup.Enabled = True
+            txtFile.Enabled = True
+            cmdFile.Enabled = True
         End If
 
         ' --- Set the processing state
@@ -245,7 +256,12 @@ Public Class BackupRestore
         ' --- Perform backup or restore?
         If radBackup.Checked Then
             ' ----- Perform Backup
-            PerformBackup()
+            Try
+                PerformBackup()
+            Catch ex As ArgumentException
+                SetProcessingState(False)
+                Throw
+            End Try
         Else
             ' ----- Perform Restore
             PerformRestore()

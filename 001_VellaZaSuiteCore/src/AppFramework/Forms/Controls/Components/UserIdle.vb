@@ -87,7 +87,7 @@ Class UserIdle
 
         ' Both values are milliseconds since system start; TickCount 500000 with dwTime 150000
         ' gives 350000, over the default 300000.
-        Return (Environment.TickCount - lastInputInformation.dwTime)
+        Return CInt(Math.Min((CLng(Environment.TickCount) - lastInputInformation.dwTime) And &HFFFFFFFFL, Integer.MaxValue))
     End Function
 
     Private Sub tmrIdleCheck_Tick(sender As Object, e As EventArgs) Handles tmrIdleCheck.Tick

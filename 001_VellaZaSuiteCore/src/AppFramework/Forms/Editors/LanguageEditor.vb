@@ -188,7 +188,7 @@ Public Class LanguageEditor
             _originalText = defaultText
             _translatedText = ""
             If _toolTipControl IsNot Nothing Then
-                _originalToolTipText = _toolTipControl.GetToolTip(_parent.Control)
+                _originalToolTipText = If(TypeOf _parent.Control Is Control, _toolTipControl.GetToolTip(CType(_parent.Control, Control)), If(TypeOf _parent.Control Is ToolStripItem, CType(_parent.Control, ToolStripItem).ToolTipText, ""))
                 _translatedToolTipText = ""
             End If
         End Sub
@@ -504,10 +504,10 @@ Public Class LanguageEditor
                 img = "VellaZaGradientPanel"
             ElseIf TypeOf _control Is HotKeyTextBox Then
                 img = "VellaZaHotKeyTextBox"
-            ElseIf TypeOf _control Is System.Windows.Forms.Label Then
-                img = "Label"
             ElseIf TypeOf _control Is System.Windows.Forms.LinkLabel Then
                 img = "LinkLabel"
+            ElseIf TypeOf _control Is System.Windows.Forms.Label Then
+                img = "Label"
             ElseIf TypeOf _control Is System.Windows.Forms.Button Then
                 img = "Button"
             ElseIf TypeOf _control Is System.Windows.Forms.CheckBox Then
@@ -534,12 +534,12 @@ Public Class LanguageEditor
             ElseIf TypeOf _control Is System.Windows.Forms.TabControl Then
                 img = "TabControl"
 
-            ElseIf TypeOf _control Is System.Windows.Forms.ToolStrip Then
-                img = "ToolStrip"
             ElseIf TypeOf _control Is System.Windows.Forms.MenuStrip Then
                 img = "MenuStrip"
             ElseIf TypeOf _control Is System.Windows.Forms.StatusStrip Then
                 img = "StatusStrip"
+            ElseIf TypeOf _control Is System.Windows.Forms.ToolStrip Then
+                img = "ToolStrip"
 
             Else
                 ' Unmatched types keep "Blank", and the type name is written to the console.

@@ -205,6 +205,10 @@ Public Class ThemeEditor
         tbrControls_Remove.Enabled = lvwControls.SelectedItems.Count > 0
 
         'Preview
+        ' A preview is kept by its BaseControl and shown again; only the placeholder labels are made anew.
+        For i As Integer = graPreview.Controls.Count - 1 To 0 Step -1
+            If TypeOf graPreview.Controls(i) Is Label AndAlso graPreview.Controls(i).Dock = DockStyle.Fill Then graPreview.Controls(i).Dispose()
+        Next
         graPreview.Controls.Clear()
         graPreview.Refresh()
 
@@ -342,10 +346,12 @@ Public Class ThemeEditor
                     End If
                 End If
             ElseIf bc.Origin = BaseControl.Origins.Custom Then
-                If bc.BaseCategory = "Common" Then
-                    tbrControls_Custom.DropDownItems.Insert(0, tsi)
-                Else
-                    tbrControls_Custom.DropDownItems.Add(tsi)
+                If newCategory Then
+                    If bc.BaseCategory = "Common" Then
+                        tbrControls_Custom.DropDownItems.Insert(0, tsi)
+                    Else
+                        tbrControls_Custom.DropDownItems.Add(tsi)
+                    End If
                 End If
             Else
                 ' Controls from any other origin are placed directly at the top of the Add menu,
@@ -419,6 +425,7 @@ Public Class ThemeEditor
                 ' cannot stay on screen.
                 If kvp.Key.EditorControlInstance IsNot Nothing Then
                     If graPreview.Controls.Contains(kvp.Key.EditorControlInstance) Then graPreview.Controls.Remove(kvp.Key.EditorControlInstance)
+                    kvp.Key.EditorControlInstance.Dispose()
                     kvp.Key._editorControlInstance = Nothing
                 End If
                 _activeTheme.Controls.Remove(kvp.Key)

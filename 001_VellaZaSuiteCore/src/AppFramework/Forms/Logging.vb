@@ -284,7 +284,8 @@ Public Class Logging
 				result.AppendLine(entry.Text)
 			Next
 		Else
-			For Each entry As Entry In App.Logging.Entries
+			For Each displayed As ListViewItem In lvwEntries.Items
+				Dim entry As Entry = DirectCast(displayed.Tag, Entry)
 				result.Append(entry.Time.ToString())
 				result.Append(vbTab)
 				result.Append(entry.Category)

@@ -140,7 +140,7 @@ Public NotInheritable Class Language
         If ctrl.Text.IsEmpty Then
             Throw New InvalidOperationException("The control has an empty (null or zero-length) .Text property.")
         End If
-        _Dialogs.Add(New TranslatedString(path, "", "", text))
+        _Dialogs.Add(New TranslatedString(path, ctrl.Text, text))
     End Sub
 
     ''' <summary>
@@ -171,11 +171,8 @@ Public NotInheritable Class Language
             _Name = name
             _Translated = translated
 
-            ' The control path is kept only when a category is given; otherwise ControlPath stays
-            ' Nothing.
-            If category.IsNotEmpty Then
-                _ControlPath = controlPath
-            End If
+            ' The control path is kept whether or not a category is given.
+            _ControlPath = controlPath
         End Sub
 
         Public Sub New()

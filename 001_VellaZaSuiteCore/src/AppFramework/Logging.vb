@@ -119,7 +119,7 @@ Namespace AppFramework
             Dim entriesCollection = New Collection(Of Entry)
 
             Try
-                Dim reader As TextReader = File.OpenText(fileName)
+                Using reader As TextReader = File.OpenText(fileName)
                 ' Each line is expected as time, category, level and text separated by tabs, the
                 ' layout Save writes.
                 While reader.Peek <> -1
@@ -144,6 +144,7 @@ Namespace AppFramework
                     End If
                 End While
                 reader.Close()
+                End Using
             Catch ex As Exception
                 ' Any error discards every entry read so far.
                 Return Nothing
@@ -172,14 +173,14 @@ Namespace AppFramework
                 ' originals by less than a second.
                 sb.Append(i.Time.ToString("yyyy/MM/dd HH:mm:ss"))
                 sb.Append(vbTab)
-                ' Tabs and CRLF are escaped so that each entry stays on one line with four fields.
-                sb.Append(If(i.Category Is Nothing, "", i.Category.Replace(vbTab, "\t").Replace(vbCrLf, "\n")))
+                ' Tabs and line breaks are escaped so that each entry stays on one line with four fields.
+                sb.Append(If(i.Category Is Nothing, "", i.Category.Replace(vbTab, "\t").Replace(vbCrLf, "\n").Replace(vbCr, "\n").Replace(vbLf, "\n")))
                 sb.Append(vbTab)
                 ' The level is written only for entries that have text. Load cannot parse a blank
                 ' level, so it drops those lines.
                 sb.Append(If(i.Text.IsNotEmpty, i.Level.ToString, ""))
                 sb.Append(vbTab)
-                sb.AppendLine(If(i.Text.IsNotEmpty, i.Text.Replace(vbTab, "\t").Replace(vbCrLf, "\n"), ""))
+                sb.AppendLine(If(i.Text.IsNotEmpty, i.Text.Replace(vbTab, "\t").Replace(vbCrLf, "\n").Replace(vbCr, "\n").Replace(vbLf, "\n"), ""))
             Next
 
             Try

@@ -295,7 +295,11 @@ Namespace AppFramework.Plugins
             ' This overload applies the same guards and the same result rule as the non-generic
             ' overload.
             If _settings Is Nothing OrElse _settingsFilename Is Nothing OrElse _settingsFilename.Length = 0 Then Return False
-            Return FileSystem.IO.File.Serializer.SaveJson(_settings, _settingsFilename, FileSystem.IO.File.Serializer.SerializerOptions.None) Is Nothing
+            ' The settings are written, read back as T and written again, all through the Serializer and its converters.
+            If FileSystem.IO.File.Serializer.SaveJson(_settings, _settingsFilename, FileSystem.IO.File.Serializer.SerializerOptions.None) IsNot Nothing Then Return False
+            Dim converted As T = FileSystem.IO.File.Serializer.LoadJson(Of T)(_settingsFilename, FileSystem.IO.File.Serializer.SerializerOptions.None)
+            If converted Is Nothing Then Return False
+            Return FileSystem.IO.File.Serializer.SaveJson(converted, _settingsFilename, FileSystem.IO.File.Serializer.SerializerOptions.None) Is Nothing
         End Function
 
 #End Region

@@ -108,20 +108,23 @@ Namespace AppFramework
 
 		Private Sub doStart()
 			' Open the named pipe.
-			_pipeServer = New NamedPipeServerStream(_Name, PipeDirection.InOut, -1, PipeTransmissionMode.Message, PipeOptions.None)
+			Dim oldPipe = _pipeServer
+			Dim pipe = New NamedPipeServerStream(_Name, PipeDirection.InOut, -1, PipeTransmissionMode.Message, PipeOptions.None)
+			_pipeServer = pipe
+			If oldPipe IsNot Nothing Then oldPipe.Dispose()
 			_IsListening = True
 
 			' Exceptions here are swallowed, including the one raised when Stop disposes the pipe
 			' during the wait.
 			Try
 				' Wait for a client to connect
-				_pipeServer.WaitForConnection()
+				pipe.WaitForConnection()
 			Catch ex As Exception
 			End Try
 
 			' The thread serves a single connection: one write, one read, then it ends.
 			Try
-				Dim ss As New StreamString(_pipeServer)
+				Dim ss As New StreamString(pipe)
 
 				' Verify our identity to the connected client using a
 				' string that the client anticipates.
@@ -129,6 +132,9 @@ Namespace AppFramework
 				ss.WriteString("I am the one true server!")
 				ss.ReadString()
 			Catch ex As Exception
+			Finally
+				If _pipeServer Is pipe Then _IsListening = False
+				pipe.Dispose()
 			End Try
 		End Sub
 
@@ -142,9 +148,12 @@ Namespace AppFramework
 				If pipeClient.IsConnected = False Then Return False
 
 				Dim ss = New StreamString(pipeClient)
-				MsgBox(ss.ReadString())
+				Dim signature = ss.ReadString()
+				MsgBox(signature)
 				' Validate the server's signature string
-				If ss.ReadString() = "I am the one true server!" Then
+				If signature = "I am the one true server!" Then
+					ss.WriteString(message)
+					Return True
 				End If
 			End Using
 

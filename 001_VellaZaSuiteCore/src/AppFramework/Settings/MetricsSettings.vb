@@ -887,7 +887,7 @@ Namespace AppFramework.Settings
 
             SetDefaults(form.Left, form.Top, form.Width, form.Height)
 
-            If Me.TopMost = form.TopMost = False Then
+            If Not Me.TopMost.HasValue OrElse Me.TopMost.Value <> form.TopMost Then
                 Me.TopMost = form.TopMost
             End If
 

@@ -342,7 +342,7 @@ Namespace AppFramework.Settings
         End Property
         <Browsable(False), EditorBrowsable(EditorBrowsableState.Never)>
         Public Function ShouldSerializeMetrics() As Boolean
-            Return _Metrics IsNot Nothing AndAlso _Metrics.List.Count > 0
+            Return _Metrics IsNot Nothing AndAlso _Metrics.List IsNot Nothing AndAlso _Metrics.List.Count > 0
         End Function
 
 

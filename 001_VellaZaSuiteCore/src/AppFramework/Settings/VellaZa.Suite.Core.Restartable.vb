@@ -218,7 +218,9 @@ Namespace AppFramework.Settings
                     Logging.Levels.Debug, Nothing)
 
                 ' Once we know that the [App.Name] key is available, setup the Framework key.
+                Dim rkParent As Microsoft.Win32.RegistryKey = rkTarget
                 rkTarget = rkTarget.CreateSubKey("AppFramework")
+                rkParent.Close()
                 ' The version recorded is that of the assembly holding this code, which need not
                 ' be the entry application's version.
                 rkTarget.SetValue("Version", System.Reflection.Assembly.GetExecutingAssembly.GetName().Version.ToString)
@@ -228,7 +230,9 @@ Namespace AppFramework.Settings
                     Logging.Levels.Debug, Nothing)
 
                 ' Once we know we have the Framework key, setup the Locations key.
+                rkParent = rkTarget
                 rkTarget = rkTarget.CreateSubKey("Locations")
+                rkParent.Close()
                 Me._parent.AddLogEntryIfEnabled(
                     String.Format("  Added {0}\AppFramework\Locations.",
                                   Me._parent._settings.Application.Name),
@@ -250,6 +254,7 @@ Namespace AppFramework.Settings
                     Logging.Levels.Debug, Nothing)
 
             Catch ex As Exception
+                If rkTarget IsNot Nothing Then rkTarget.Close()
                 Me._parent.AddLogEntryIfEnabled(
                     String.Format("Error accessing registry: {0}",
                                   ex.Message),
@@ -353,13 +358,16 @@ Namespace AppFramework.Settings
                 results.DeleteFromDisk(False)
             End If
 
-            ' The extension changes only after the existence check above, so only the .tmp or
-            ' plain-name path is cleared. A file already at the renamed path is left alone.
+            ' The extension changes after the existence check above, so a file already at the
+            ' renamed path is cleared as well.
             ' ChangeExtension replaces any extension in the name: "report.v1" with "txt" becomes
             ' "report.txt". With the default "tmp", a given name such as "report" keeps no
             ' extension at all.
             If Not (fileExtension.ToUpperInvariant = "TMP") Then
                 results = System.IO.Path.ChangeExtension(results, fileExtension)
+                If results.ExistsOnDisk.Item1 Then
+                    results.DeleteFromDisk(False)
+                End If
             End If
 
             If removeOnExit Then
@@ -521,7 +529,9 @@ Namespace AppFramework.Settings
 
             ' The outcome of removing the source folder is not checked. OK is returned and
             ' SetupPaths runs whatever that outcome is.
-            _Path._applicationData.DeleteDirectoryFromDisk(True, False)
+            If deleteOriginal Then
+                _Path._applicationData.DeleteDirectoryFromDisk(True, False)
+            End If
             _parent._isPortable = _parent.Parameters.Contains("portable") OrElse _parent.Parameters.Contains("local")
             _parent.SetupPaths(True)
 

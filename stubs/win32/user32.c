@@ -31,3 +31,11 @@ int GetLastInputInfo(LASTINPUTINFO *plii)
     plii->dwTime = (uint32_t)(now.tv_sec * 1000 + now.tv_nsec / 1000000);
     return 1;
 }
+
+/* 001's icon conversions and Systray release the HICON that Bitmap.GetHicon made. Under Mono that
+ * handle is not a Win32 icon, so there is nothing to destroy here. */
+int DestroyIcon(void *hIcon)
+{
+    (void)hIcon;
+    return 1;
+}

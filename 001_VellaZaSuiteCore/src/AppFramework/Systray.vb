@@ -218,11 +218,7 @@ Namespace AppFramework
 
                     ' Nothing clears the tray image. Any other bitmap is converted to an Icon each
                     ' time the property is set.
-                    If _bitmap Is Nothing Then
-                        _notifyIcon.Icon = Nothing
-                    Else
-                        _notifyIcon.Icon = Icon.FromHandle(_bitmap.GetHicon())
-                    End If
+                    SetNotifyIconImage()
                 End If
             End Set
         End Property
@@ -299,8 +295,8 @@ Namespace AppFramework
             End Get
             Set(ByVal value As Boolean)
                 ' The flag is stored before the window call, so it keeps the new value even when
-                ' the call throws for a missing MainForm. Only this setter changes the flag;
-                ' HideWindow, ShowWindow and minimising leave it unchanged.
+                ' the call throws for a missing MainForm. HideWindow and ShowWindow also keep the
+                ' flag in step with the form.
                 _isMainWindowInSystray = value
                 If _isMainWindowInSystray Then
                     HideWindow()
@@ -334,6 +330,7 @@ Namespace AppFramework
             If _parent.MainForm Is Nothing Then Throw New InvalidOperationException($"The {NameOf(_parent.MainForm)} property must not be null (Nothing in Visual Basic). Set it before calling this method.")
 
             _parent.MainForm.Show()
+            _isMainWindowInSystray = False
             _parent.MainForm.WindowState = FormWindowState.Normal
 
             ' Compensation is added to the restored size. For example, 800 wide with
@@ -373,6 +370,7 @@ Namespace AppFramework
                 _parent.MainForm.WindowState = FormWindowState.Minimized 'Raises Resize event which hides the form
             End If
             _parent.MainForm.Hide()
+            _isMainWindowInSystray = True
 
 
             ' True tells listeners the form is now in the tray.
@@ -408,13 +406,32 @@ Namespace AppFramework
             ' fallback is not written back to Text.
             _notifyIcon.Text = If(_text.IsNotEmpty(), _text, _parent.Settings.Application.Name)
             ' With no bitmap the icon is cleared, and the tray entry shows no image.
-            _notifyIcon.Icon = If(_bitmap Is Nothing, Nothing, Icon.FromHandle(_bitmap.GetHicon()))
+            SetNotifyIconImage()
 
             _notifyIcon.ContextMenuStrip = _contextMenuStrip
             _notifyIcon.Visible = _visible
 
             AddHandlers()
 
+        End Sub
+
+        Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
+
+        ''' <summary>
+        ''' Converts the stored bitmap to the tray icon and releases the previous icon
+        ''' </summary>
+        Private Sub SetNotifyIconImage()
+            Dim oldIcon As Icon = _notifyIcon.Icon
+            If _bitmap Is Nothing Then
+                _notifyIcon.Icon = Nothing
+            Else
+                Dim hIcon As IntPtr = _bitmap.GetHicon()
+                Using tmp As Icon = Icon.FromHandle(hIcon)
+                    _notifyIcon.Icon = CType(tmp.Clone(), Icon)
+                End Using
+                DestroyIcon(hIcon)
+            End If
+            If oldIcon IsNot Nothing Then oldIcon.Dispose()
         End Sub
 
         ''' <summary>
@@ -475,11 +492,11 @@ Namespace AppFramework
 
         ''' <summary>
         ''' Resize fires for every size change, and only the minimised state hides. This handler
-        ''' does not consult HideToSystrayOnMinimise, so any minimise of an attached form hides it.
+        ''' hides only when HideToSystrayOnMinimise is on and the tray icon exists.
         ''' </summary>
         Private Sub Form_Resize(ByVal sender As Object, ByVal e As EventArgs)
 
-            If _mainForm.WindowState = FormWindowState.Minimized Then
+            If _mainForm.WindowState = FormWindowState.Minimized AndAlso _HideToSystrayOnMinimise AndAlso _notifyIcon IsNot Nothing Then
                 HideWindow()
             End If
 
@@ -557,10 +574,10 @@ Namespace AppFramework
             If Not Me.disposedValue Then
                 If disposing Then ' dispose managed state (managed objects).
 
-                    ' The main form handlers are detached only when an icon exists.
+                    ' The main form handlers are detached whether or not an icon exists.
+                    RemoveHandlersFromMainForm()
                     If Not _notifyIcon Is Nothing Then
                         RemoveHandlers()
-                        RemoveHandlersFromMainForm()
 
                         ' The icon is hidden and its image dropped before release, so the tray
                         ' entry goes away with it.

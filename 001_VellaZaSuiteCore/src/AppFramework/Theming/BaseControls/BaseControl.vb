@@ -329,11 +329,11 @@ Namespace AppFramework.Theming.BaseControls
 
                 Dim ctrl = CType(control, Control)
 
-                If Not ctrl.BackColor.ToArgb.Equals(BackColor) Then
+                If Not ctrl.BackColor.ToArgb.Equals(BackColor.ToArgb) Then
                     ctrl.BackColor = BackColor
                 End If
 
-                If Not ctrl.ForeColor.ToArgb.Equals(ForeColor) Then
+                If Not ctrl.ForeColor.ToArgb.Equals(ForeColor.ToArgb) Then
                     ctrl.ForeColor = ForeColor
                 End If
 

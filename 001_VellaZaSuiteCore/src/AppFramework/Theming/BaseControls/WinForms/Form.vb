@@ -24,7 +24,7 @@ Namespace AppFramework.Theming.BaseControls.WinForms
 
 		<Category("Appearance (Form)"),
 		 Browsable(True),
-		 DefaultValue(1.0F),
+		 DefaultValue(1.0),
 		 XmlAttribute,
 		 Description("")>
 		Public Property Opacity() As Double
@@ -40,7 +40,7 @@ Namespace AppFramework.Theming.BaseControls.WinForms
 
 		<Category("Appearance (Form)"),
 		 Browsable(True),
-		 DefaultValue(GetType(Color), "0,0,0,0"),
+		 DefaultValue(GetType(Color), ""),
 		 XmlAttribute,
 		 Description("")>
 		Public Property TransparencyKey() As Color

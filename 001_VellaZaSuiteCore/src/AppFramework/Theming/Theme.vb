@@ -185,10 +185,10 @@ Namespace AppFramework.Theming
 
                                         If bc.Name.IsNotEmpty Then
                                             For Each n As String In attribNames
-                                                ' A name matches a key equal to it or containing it.
-                                                ' For example, "panel1" matches "Form1.panel1" and
-                                                ' also "Form1.groupBox1.panel10".
-                                                If (n = kvp.Key) OrElse kvp.Key.Contains(n) Then
+                                                ' A name matches a key equal to it or ending in it
+                                                ' as whole path segments. For example, "panel1"
+                                                ' matches "Form1.panel1" but not "Form1.groupBox1.panel10".
+                                                If (n = kvp.Key) OrElse kvp.Key.EndsWith("." & n, StringComparison.Ordinal) Then
                                                     attribMatch = True
                                                     Exit For
                                                 End If

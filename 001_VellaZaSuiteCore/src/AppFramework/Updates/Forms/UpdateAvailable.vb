@@ -101,6 +101,7 @@ Friend Class UpdateAvailable
         If fadeInOpacity >= 1.0F Then
             Me.tmrFadeIn.Enabled = False
             fadeInOpacity = 1.0F
+            Me.Opacity = fadeInOpacity
         Else
             Me.Opacity = fadeInOpacity
         End If

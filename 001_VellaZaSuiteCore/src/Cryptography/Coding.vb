@@ -38,9 +38,8 @@ Namespace Cryptography
 
             Dim encodedText As String = ""
             Try
-                ' Encoding.ASCII replaces every non-ASCII character with "?", so such text does
-                ' not come back unchanged when decoded.
-                encodedText = Convert.ToBase64String(Encoding.ASCII.GetBytes(text.ToCharArray()))
+                ' Encoding.UTF8 keeps every character, and ASCII text gives the same bytes as before.
+                encodedText = Convert.ToBase64String(Encoding.UTF8.GetBytes(text.ToCharArray()))
             Catch ex As Exception
                 ' On any failure the input is returned as it was, so callers cannot tell encoded
                 ' output from a failed call.
@@ -63,8 +62,8 @@ Namespace Cryptography
             Dim decodedText As String = ""
             Try
                 byteArray = Convert.FromBase64String(text)
-                ' Decoded bytes above 127 become "?" under Encoding.ASCII.
-                decodedText = Encoding.ASCII.GetString(byteArray)
+                ' Decoded bytes are read as UTF-8, which matches Base64Encode and plain ASCII.
+                decodedText = Encoding.UTF8.GetString(byteArray)
             Catch ex As Exception
                 ' Text that is not valid Base64 is returned unchanged, not thrown on.
                 decodedText = text
@@ -233,7 +232,7 @@ Namespace Cryptography
             For intPosition = 0 To value.Length - 1
 
                 ' Get the ASCII value of the current character.
-                intCharValue = Asc(value.Substring(intPosition, 1))
+                intCharValue = AscW(value(intPosition))
 
                 ' See if it's between "a" and "m", in which case add 13 to the value.
                 If intCharValue >= Asc("a") And intCharValue <= Asc("m") Then
@@ -255,7 +254,7 @@ Namespace Cryptography
                 End If
 
                 ' Add the converted character to the StringBuilder.
-                strBuilder.Append(Chr(intCharValue))
+                strBuilder.Append(ChrW(intCharValue))
             Next
 
             ' Return the string value.
@@ -356,7 +355,7 @@ Namespace Cryptography
             Dim value As New StringBuilder(length)
             For index As Integer = 1 To length
                 ' Each code from Next goes through Chr, so the bounds given are character codes.
-                value.Append(Chr(Utility.Helpers.Random.Next(32, 126)))
+                value.Append(Chr(Utility.Helpers.Random.Next(32, 127)))
             Next
 
             Return value.ToString()

@@ -49,7 +49,7 @@ Namespace EasterEggs.Diskmag
         <Category("")>
         <Description("")>
         <Browsable(True)>
-        <DefaultValue(GetType(Color), "0,0,0,0")>
+        <DefaultValue(GetType(Color), "")>
         Public Property BodyForeColor As Color = Color.Empty
 
         ''' <summary>

@@ -205,16 +205,22 @@ Friend Class Form
         Dim cntEditorial As Integer
         Dim cntArticle As Integer
         ' Only four editorial and eight article slots exist. A fifth editorial or ninth article
-        ' finds no label by name, and setting its Text throws.
+        ' has no slot and is not listed.
         For Each article As Article In database.Articles
             ' Category matching ignores case. Articles in any other category are not listed.
             If article.Category.ToLower = "editorial" Then
+                If cntEditorial > 3 Then
+                    Continue For
+                End If
                 panelMenu.Controls("labArticle_Editorial" & cntEditorial.ToString).Text = article.Name
                 panelMenu.Controls("labArticle_Editorial" & cntEditorial.ToString).Cursor = Cursors.Hand
                 panelMenu.Controls("labArticle_Editorial" & cntEditorial.ToString).Tag = article
                 panelMenu.Controls("labArticle_EditorialAuthor" & cntEditorial.ToString).Text = article.Author
                 cntEditorial += 1
             ElseIf article.Category.ToLower = "article" Then
+                If cntArticle > 7 Then
+                    Continue For
+                End If
                 panelMenu.Controls("labArticle_Article" & cntArticle.ToString).Text = article.Name
                 panelMenu.Controls("labArticle_Article" & cntArticle.ToString).Cursor = Cursors.Hand
                 panelMenu.Controls("labArticle_Article" & cntArticle.ToString).Tag = article

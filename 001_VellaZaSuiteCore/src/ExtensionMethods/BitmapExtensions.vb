@@ -16,10 +16,19 @@ Public Module BitmapExtensions
 	<Extension()>
 	Public Function ToIcon(ByVal bitmap As Bitmap) As Icon
 		If bitmap Is Nothing Then Return Nothing
-		' The native handle from GetHicon stays with the caller: disposing the returned Icon does
-		' not release it.
-		Return Icon.FromHandle(bitmap.GetHicon)
+		' The returned Icon is a copy that owns its handle; the native handle from GetHicon is
+		' released here.
+		Dim hIcon As IntPtr = bitmap.GetHicon
+		Try
+			Using temp As Icon = Icon.FromHandle(hIcon)
+				Return CType(temp.Clone, Icon)
+			End Using
+		Finally
+			DestroyIcon(hIcon)
+		End Try
 	End Function
+
+	Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
 
 	''' <summary>
 	''' Returns an <see cref="Icon"/> created from this <seealso cref="Bitmap"/>.
@@ -39,17 +48,22 @@ Public Module BitmapExtensions
 	<Extension()>
 	Public Sub GaussianBlur(ByRef bitmap As Bitmap, ByVal alphaEdgesOnly As Boolean, ByVal blurSize As Size)
 
-		' Reads and writes the same bitmap, so each average takes in neighbours already replaced
-		' earlier in the scan: earlier columns, and rows above y in this column.
+		' Reads from an unmodified copy and writes to the bitmap, so each average takes in only
+		' original neighbours.
+		Dim source As New Bitmap(bitmap)
+		Try
 		For x As Integer = 0 To bitmap.Width - 1
 			For y As Integer = 0 To bitmap.Height - 1
 				If Not alphaEdgesOnly Then
-					bitmap.SetPixel(x, y, Average(bitmap, blurSize, bitmap.PhysicalDimension, x, y))
-				ElseIf bitmap.GetPixel(x, y).A <> 255 Then
-					bitmap.SetPixel(x, y, Average(bitmap, blurSize, bitmap.PhysicalDimension, x, y))
+					bitmap.SetPixel(x, y, Average(source, blurSize, bitmap.PhysicalDimension, x, y))
+				ElseIf source.GetPixel(x, y).A <> 255 Then
+					bitmap.SetPixel(x, y, Average(source, blurSize, bitmap.PhysicalDimension, x, y))
 				End If
 			Next
 		Next
+		Finally
+			source.Dispose()
+		End Try
 	End Sub
 
 	Private Function Average(ByRef bitmap As Bitmap, ByVal size As Size, ByVal imageSize As SizeF, ByVal pixelX As Integer, ByVal pixelY As Integer) As Color

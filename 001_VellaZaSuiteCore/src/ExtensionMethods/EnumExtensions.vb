@@ -129,7 +129,7 @@ Public Module EnumExtensions
 	''' </summary>
 	Private Class FlagValue
 		Private _uint64 As Type = GetType(ULong)
-		Private _uint32 As Type = GetType(Long)
+		Private _uint32 As Type = GetType(UInteger)
 		Public Signed As Long?
 		Public Unsigned As ULong?
 		''' <summary>

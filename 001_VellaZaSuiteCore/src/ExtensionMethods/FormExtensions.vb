@@ -25,9 +25,10 @@ Namespace ExtensionMethods
             data.SizeOfData = accentStructSize
             data.Data = accentPtr
 
-            SetWindowCompositionAttribute(form.Handle, data)
+            Dim applied As Boolean = CBool(SetWindowCompositionAttribute(form.Handle, data))
             ' Freed as soon as the call returns, so data.Data must not be used after this line.
             Marshal.FreeHGlobal(accentPtr)
+            Return applied
         End Function
 
         <System.Runtime.CompilerServices.Extension()>
@@ -51,8 +52,9 @@ Namespace ExtensionMethods
             data.SizeOfData = accentStructSize
             data.Data = accentPtr
 
-            SetWindowCompositionAttribute(form.Handle, data)
+            Dim applied As Boolean = CBool(SetWindowCompositionAttribute(form.Handle, data))
             Marshal.FreeHGlobal(accentPtr)
+            Return applied
         End Function
 
     End Module

@@ -12,10 +12,19 @@ Namespace ExtensionMethods
             ' Nothing passes through as Nothing here, whereas ToHIcon throws.
             If image Is Nothing Then Return Nothing
             ' Throws InvalidCastException for any Image that is not a Bitmap, such as a Metafile.
-            ' Icon.FromHandle does not take ownership of the HICON from GetHicon, so that handle
-            ' is not released with the Icon.
-            Return System.Drawing.Icon.FromHandle(DirectCast(image, System.Drawing.Bitmap).GetHicon)
+            ' Icon.FromHandle does not take ownership of the HICON from GetHicon, so an owned copy
+            ' is returned and that handle is released here.
+            Dim hIcon As System.IntPtr = DirectCast(image, System.Drawing.Bitmap).GetHicon
+            Try
+                Using temp As System.Drawing.Icon = System.Drawing.Icon.FromHandle(hIcon)
+                    Return DirectCast(temp.Clone(), System.Drawing.Icon)
+                End Using
+            Finally
+                DestroyIcon(hIcon)
+            End Try
         End Function
+
+        Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As System.IntPtr) As Boolean
 
         <System.Runtime.CompilerServices.Extension()>
         Public Function Opacity(ByRef image As System.Drawing.Image, ByVal alpha As Single) As System.Drawing.Image

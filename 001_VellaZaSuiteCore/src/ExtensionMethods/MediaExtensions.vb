@@ -32,7 +32,7 @@ Namespace ExtensionMethods
             Using memStream As System.IO.MemoryStream = New IO.MemoryStream()
                 ' Always encodes as PNG, whatever the source format was.
                 bitmap.Save(memStream, System.Drawing.Imaging.ImageFormat.Png)
-                Return memStream.GetBuffer
+                Return memStream.ToArray
             End Using
         End Function
 

@@ -111,10 +111,12 @@ Namespace ExtensionMethods
 
         <Runtime.CompilerServices.Extension()>
         Public Function GetNearestPower(value As Integer, Optional toThePowerOf As Integer = 2) As Integer
-            ' The ratio of logarithms gives the exponent, rounded to the nearest whole number. The
-            ' Double from Math.Pow is converted to Integer on return. With base 2, 5 gives 4 and 6
-            ' gives 8.
-            Return Math.Pow(toThePowerOf, Math.Round(Math.Log(value) / Math.Log(toThePowerOf)))
+            ' The ratio of logarithms gives the exponent, rounded down, and the nearer of that power
+            ' and the next one is returned, the higher one on a tie. The Double is converted to
+            ' Integer on return. With base 2, 5 gives 4 and 6 gives 8.
+            Dim lower As Double = Math.Pow(toThePowerOf, Math.Floor(Math.Log(value) / Math.Log(toThePowerOf)))
+            Dim upper As Double = lower * toThePowerOf
+            Return If(value - lower < upper - value, lower, upper)
         End Function
 
         <Runtime.CompilerServices.Extension()>
@@ -168,6 +170,8 @@ Namespace ExtensionMethods
                     Return String.Format("{0} Millions {1}", ToWrittenNumber(value \ 1000000), ToWrittenNumber(value Mod 1000000))
                 Case 1000000000 To 1999999999
                     Return String.Format("One Billion {0}", ToWrittenNumber(value Mod 1000000000))
+                Case Is < 0
+                    Throw New System.ArgumentOutOfRangeException("value")
                 Case Else
                     ' Reached for 2,000,000,000 up to Integer.MaxValue, where value \ 1000000000
                     ' is always 2.

@@ -716,13 +716,13 @@ Namespace ExtensionMethods
             End If
 
             ' Find the end of the value.
-            Dim [end] As Integer = If(endString.IsEmpty(), value.Length, value.IndexOf(endString))
+            Dim [end] As Integer = If(endString.IsEmpty(), value.Length, value.IndexOf(endString, start + startString.Length))
             If [end] < 0 Then
                 Return Nothing
             End If
 
             ' Now we can trim the string to just get the input.
-            start += 1 ' Skip past the '<'.
+            start += startString.Length ' Skip past the start marker.
             [end] -= start
             Return value.Substring(start, [end])
         End Function
@@ -1354,7 +1354,7 @@ Namespace ExtensionMethods
 
             ' Adding 1 skips the delimiter itself.
             Dim index As Integer = value.IndexOf(delimiter) + 1
-            If index >= value.Length - 1 Then
+            If index >= value.Length Then
                 Return ""
             End If
 
@@ -1399,7 +1399,7 @@ Namespace ExtensionMethods
             End If
 
             Dim iPos As Integer = text.IndexOf(from, StringComparison.CurrentCulture)
-            If iPos > 0 Then
+            If iPos >= 0 Then
                 ' The result starts with the from string itself, so "a=b" with "=" gives "=b".
                 Return text.Substring(iPos)
             Else
@@ -1583,11 +1583,11 @@ Namespace ExtensionMethods
                 Throw New ArgumentNullException("text", "text parameter is null (Nothing in Visual Basic) or empty.")
             End If
 
-            If Not text.StartsWith(CStr(wrapCharacter)) AndAlso Not text.EndsWith(CStr(wrapCharacter)) Then
+            If Not (text.StartsWith(CStr(wrapCharacter)) AndAlso text.EndsWith(CStr(wrapCharacter))) Then
                 Return text
             End If
 
-            Return text.Trim(wrapCharacter)
+            Return If(text.Length = 1, "", text.Substring(1, text.Length - 2))
         End Function
 
 
@@ -1794,7 +1794,7 @@ Namespace ExtensionMethods
                     Next
                 End If
 
-                If word.Length = 1 Then
+                If word.Length <= 1 Then
                     If Not isException Then
                         stringBuilder.Append(word.ToUpper)
                     Else
@@ -1850,7 +1850,7 @@ Namespace ExtensionMethods
 
             Dim index As Integer = value.FilterIndex
             Dim filters() As String = value.Filter.Split("|"c)
-            Dim relevant As String = filters(index)
+            Dim relevant As String = filters(index * 2 - 1)
             If relevant.IsEmpty() Then
                 Return Nothing
             End If
@@ -2053,7 +2053,7 @@ Namespace ExtensionMethods
 
         <Extension>
         Public Function ExploreDirectory(path As String, Optional preSelect As Boolean = False) As Boolean
-            Return FileSystem.IO.Directory.Explore(path, False, Nothing)
+            Return FileSystem.IO.Directory.Explore(path, preSelect, Nothing)
         End Function
 
         <Extension>

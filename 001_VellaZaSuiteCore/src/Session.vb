@@ -29,14 +29,14 @@ Public Class Session
 	Public Shared Function Sleep(Optional options As SleepOptions = SleepOptions.None) As Boolean
 		' Force passes force=True to SetSuspendState, and DisableWakeEvent stops wake events
 		' from resuming the machine.
-		System.Windows.Forms.Application.SetSuspendState(System.Windows.Forms.PowerState.Suspend, options.HasFlag(SleepOptions.Force), options.HasFlag(SleepOptions.DisableWakeEvent))
+		Return System.Windows.Forms.Application.SetSuspendState(System.Windows.Forms.PowerState.Suspend, options.HasFlag(SleepOptions.Force), options.HasFlag(SleepOptions.DisableWakeEvent))
 	End Function
 
 	''' <summary>
 	''' The flags combine, so Force Or DisableWakeEvent (3) passes True for both arguments.
 	''' </summary>
 	Public Shared Function Hibernate(Optional options As HibernateOptions = HibernateOptions.None) As Boolean
-		System.Windows.Forms.Application.SetSuspendState(System.Windows.Forms.PowerState.Hibernate, options.HasFlag(HibernateOptions.Force), options.HasFlag(HibernateOptions.DisableWakeEvent))
+		Return System.Windows.Forms.Application.SetSuspendState(System.Windows.Forms.PowerState.Hibernate, options.HasFlag(HibernateOptions.Force), options.HasFlag(HibernateOptions.DisableWakeEvent))
 	End Function
 
 	Public Shared Function Shutdown(Optional options As ShutdownOptions = ShutdownOptions.None) As Boolean
@@ -54,7 +54,8 @@ Public Class Session
 		' True means only that shutdown.exe was started, not that the session operation
 		' succeeded. Any start failure gives False.
 		Try
-			Process.Start(info)
+			Using Process.Start(info)
+			End Using
 
 		Catch ex As Exception
 			Return False

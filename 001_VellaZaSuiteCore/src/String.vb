@@ -113,8 +113,8 @@ Public Class [String]
 			results = results & items(Index) & delimiter
 		Next Index
 
-		' The last character is removed, which is the delimiter appended after the final item.
-		Return results.Substring(0, results.Length - 1)
+		' The trailing delimiter appended after the final item is removed.
+		Return results.Substring(0, results.Length - Len(delimiter))
 	End Function
 
 	''' <summary>
@@ -134,7 +134,7 @@ Public Class [String]
 			Dim resultArrayList As ArrayList = New ArrayList(stringArray.Length)
 
 			For Each s As String In stringArray
-				If (s.Length > 0) Then resultArrayList.Add(s)
+				If (Not String.IsNullOrEmpty(s)) Then resultArrayList.Add(s)
 			Next
 
 			resultArrayList.TrimToSize()

@@ -19,6 +19,7 @@ Namespace Utility
 		Shared Sub PlayMp3(ByVal fileName As String)
 			' The alias Mp3File names the opened device so the Play command can reach it. The
 			' quotes keep a path with spaces as one argument.
+			mciSendString("close Mp3File", Nothing, 0, 0)
 			mciSendString("open """ & fileName & """ type MPEGVideo alias Mp3File", Nothing, 0, 0)
 			mciSendString("Play Mp3File", Nothing, 0, 0)
 		End Sub

@@ -49,7 +49,7 @@ Namespace Utility
 		''' <returns>System.Drawing.Color</returns>
 		Public Shared Function GetRandomColor() As System.Drawing.Color
 			' The three-argument FromArgb makes the result fully opaque.
-			Return System.Drawing.Color.FromArgb(Helpers.Random.Next(0, 255), Helpers.Random.Next(0, 255), Helpers.Random.Next(0, 255))
+			Return System.Drawing.Color.FromArgb(Helpers.Random.Next(0, 256), Helpers.Random.Next(0, 256), Helpers.Random.Next(0, 256))
 		End Function
 
 		''' <summary>

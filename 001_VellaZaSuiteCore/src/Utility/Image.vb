@@ -103,6 +103,8 @@ Namespace Utility
             Dim g As Drawing.Graphics = Drawing.Graphics.FromImage(returnImage)
             ia.SetColorMatrix(cm)
             g.DrawImage(image, r, 0, 0, image.Width, image.Height, GraphicsUnit.Pixel, ia)
+            g.Dispose()
+            ia.Dispose()
 
             Return returnImage
         End Function
@@ -154,6 +156,7 @@ Namespace Utility
                             GraphicsUnit.Pixel,
                             attributes)
             End Using
+            attributes.Dispose()
 
             Return returnImage
         End Function
@@ -386,9 +389,9 @@ Namespace Utility
                 ' returns the decoded image at its native size.
                 If width > 0 AndAlso height > 0 Then
                     Dim targetSize As RectangleF = ScaleToFit(image, New RectangleF(0, 0, width, height), True)
-                    ' The copy keeps the source pixel format. For an indexed format,
-                    ' Graphics.FromImage throws, and the catch below turns that into Nothing.
-                    Dim scaledImage As New Bitmap(CInt(targetSize.Width), CInt(targetSize.Height), image.PixelFormat)
+                    ' The copy keeps the source pixel format, except that an indexed format,
+                    ' which Graphics.FromImage cannot draw into, is copied as 32-bit ARGB.
+                    Dim scaledImage As New Bitmap(CInt(targetSize.Width), CInt(targetSize.Height), If((image.PixelFormat And PixelFormat.Indexed) = PixelFormat.Indexed, PixelFormat.Format32bppArgb, image.PixelFormat))
                     Using gfx As Drawing.Graphics = Drawing.Graphics.FromImage(scaledImage)
                         ' QualityModes.Default leaves the Graphics settings untouched.
                         Select Case quality
@@ -413,9 +416,10 @@ Namespace Utility
                             ' offsets are ignored and the image is drawn from the top-left corner.
                             gfx.DrawImage(image, -1, -1, targetSize.Width + 1, targetSize.Height + 1)
                         Else
-                            gfx.DrawImage(image, (width - image.Width) \ 2, (height - image.Height) \ 2, image.Width, image.Height)
+                            gfx.DrawImage(image, (CInt(targetSize.Width) - image.Width) \ 2, (CInt(targetSize.Height) - image.Height) \ 2, image.Width, image.Height)
                         End If
 
+                        image.Dispose()
                         Return scaledImage
                     End Using
                 Else
@@ -461,26 +465,24 @@ Namespace Utility
                     ' displayWidth is an end coordinate, not a width from x. Tiles step by width
                     ' minus one, so they overlap by a pixel, and the last tile may overhang the
                     ' end. Example: x 10 with a 50-pixel image and displayWidth 200 places tiles
-                    ' at 10, 59, 108 and 157. The image must be wider than 1 pixel, since a width
-                    ' of 1 gives Step 0 and the loop never ends.
-                    For i As Integer = x To displayWidth Step image.Width - 1
+                    ' at 10, 59, 108 and 157. An image 1 pixel wide steps by 1.
+                    For i As Integer = x To displayWidth Step Math.Max(image.Width - 1, 1)
                         gfx.DrawImage(image, i, y, image.Width, image.Height)
                     Next
 
                     Exit Select
                 Case DrawModes.TileY
-                    ' The same rules as TileX apply vertically. The image must be taller than 1
-                    ' pixel.
-                    For i As Integer = y To displayHeight Step image.Height - 1
+                    ' The same rules as TileX apply vertically.
+                    For i As Integer = y To displayHeight Step Math.Max(image.Height - 1, 1)
                         gfx.DrawImage(image, x, i, image.Width, image.Height)
                     Next
 
                     Exit Select
                 Case DrawModes.TileXY
-                    For i As Integer = x To displayWidth Step image.Width - 1
+                    For i As Integer = x To displayWidth Step Math.Max(image.Width - 1, 1)
 
                         'DrawImage background tiles
-                        For j As Integer = y To displayHeight Step image.Height - 1
+                        For j As Integer = y To displayHeight Step Math.Max(image.Height - 1, 1)
                             gfx.DrawImage(image, i, j, image.Width, image.Height)
                         Next
                     Next
@@ -499,6 +501,7 @@ Namespace Utility
                     ' member.
                     Throw New InvalidOperationException(String.Format("The {0} parameter is not of a valid value.", "drawMode"))
             End Select
+            image.Dispose()
         End Sub
 
         ''' <summary>
@@ -572,6 +575,10 @@ Namespace Utility
                 cnt = cnt + 1
             Next
             graphics.TextRenderingHint = backTextRenderingHintdef
+            TextBrush.Dispose()
+            TextPen.Dispose()
+            pathOut.Dispose()
+            drawFormat.Dispose()
         End Sub
 
         ''' <summary>
@@ -682,6 +689,7 @@ Namespace Utility
             gr.DrawImage(overlayImage, 0, 0)
             gr.Dispose()
             newgr.Dispose()
+            overlayImage.Dispose()
 
             Return image
         End Function
@@ -708,6 +716,8 @@ Namespace Utility
             x.RotateAt(degrees, New PointF(bitmap.Width / 2.0F, bitmap.Height / 2.0F))
             g.Transform = x
             g.DrawImage(bitmap, 0, 0, bitmap.Width, bitmap.Height)
+            g.Dispose()
+            x.Dispose()
             Return targetBitmap
         End Function
 
@@ -765,7 +775,7 @@ Namespace Utility
                 If image.Width > width OrElse image.Height > height Then
                     gfx.DrawImage(image, -1, -1, targetSize.Width + 1, targetSize.Height + 1)
                 Else
-                    gfx.DrawImage(image, (width - image.Width) \ 2, (height - image.Height) \ 2, image.Width, image.Height)
+                    gfx.DrawImage(image, (CInt(targetSize.Width) - image.Width) \ 2, (CInt(targetSize.Height) - image.Height) \ 2, image.Width, image.Height)
                 End If
             End Using
 
@@ -775,6 +785,9 @@ Namespace Utility
                         ' Save without a format writes PNG for a bitmap created in memory.
                         thumbnail.Save(destinationFilename)
                     Catch ex As Exception
+                        gfx.Dispose()
+                        image.Dispose()
+                        thumbnail.Dispose()
                         Return False
                     End Try
 
@@ -783,6 +796,9 @@ Namespace Utility
                     Try
                         thumbnail.Save(destinationFilename, Drawing.Imaging.ImageFormat.Gif)
                     Catch ex As Exception
+                        gfx.Dispose()
+                        image.Dispose()
+                        thumbnail.Dispose()
                         Return False
                     End Try
 
@@ -799,6 +815,9 @@ Namespace Utility
                     Try
                         thumbnail.Save(destinationFilename, jgpEncoders(1), myEncoderParameters)
                     Catch ex As Exception
+                        gfx.Dispose()
+                        image.Dispose()
+                        thumbnail.Dispose()
                         Return False
                     End Try
 

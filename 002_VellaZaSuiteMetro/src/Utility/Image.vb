@@ -58,6 +58,7 @@ Namespace Utility
                             GraphicsUnit.Pixel,
                             attributes)
             End Using
+            attributes.Dispose()
 
             Return returnImage
         End Function

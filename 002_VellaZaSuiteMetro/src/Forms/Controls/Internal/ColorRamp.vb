@@ -225,8 +225,8 @@ Namespace Forms.Controls.Internal
 
         Public ReadOnly Property IsAnimating() As Boolean
             Get
-                ' This stays True until the tick after the last colour, so it is still True while
-                ' the final forward colour is being handled.
+                ' This turns False on the tick that reaches the last colour, so it is already False
+                ' while that final colour is being handled.
                 Return Me.tmrAnimation.Enabled
             End Get
         End Property
@@ -249,20 +249,26 @@ Namespace Forms.Controls.Internal
             End If
 
 
-            ' The lists are reused only when the ramp already holds exactly Steps colours. The
-            ' brush list is only allocated in the branch that reallocates the ramp.
+            ' The lists are reused only when the ramp already holds exactly Steps colours. Old
+            ' brushes are disposed before a new list replaces them; a reused list keeps its brushes,
+            ' which receivers may still hold, and they take the new colours.
             If Me._ramp Is Nothing OrElse Me._ramp.Count <> Me._steps Then
                 Me._ramp = New List(Of System.Drawing.Color)(Me._steps)
 
                 If Me._createRampBrushes Then
+                    If Me._rampBrushes IsNot Nothing Then
+                        For Each oldBrush As System.Drawing.SolidBrush In Me._rampBrushes
+                            oldBrush.Dispose()
+                        Next
+                    End If
                     Me._rampBrushes = New List(Of System.Drawing.SolidBrush)(Me._steps)
                 End If
 
             Else
                 Me._ramp.Clear()
 
-                If Me._rampBrushes IsNot Nothing Then
-                    Me._rampBrushes.Clear()
+                If Me._rampBrushes Is Nothing AndAlso Me._createRampBrushes Then
+                    Me._rampBrushes = New List(Of System.Drawing.SolidBrush)(Me._steps)
                 End If
             End If
 
@@ -288,7 +294,11 @@ Namespace Forms.Controls.Internal
                     Me.Ramp.Add(color)
 
                     If Me._createRampBrushes Then
-                        Me.RampBrushes.Add(New System.Drawing.SolidBrush(color))
+                        If i < Me.RampBrushes.Count Then
+                            Me.RampBrushes(i).Color = color
+                        Else
+                            Me.RampBrushes.Add(New System.Drawing.SolidBrush(color))
+                        End If
                     End If
                 Next
             End Using
@@ -349,16 +359,18 @@ Namespace Forms.Controls.Internal
                 End If
             End If
 
+            Dim turnsRound As Boolean = Me._animationMode = AnimationModes.BoundaryBounce AndAlso Me._ramp.Count > 1 AndAlso (Me._playLimit <= 0 OrElse Me._playCount < Me._playLimit)
             If Me._direction = ColorRamp.Directions.Forwards Then
 
-                ' Reaching the end takes two ticks. The tick that lands on the last index raises
-                ' with IsCompleted False, and the next tick only stops the timer without raising
-                ' anything. So ticks never report IsCompleted True; only FinishAnimation does.
+                ' The tick that lands on the last index stops the timer, unless BoundaryBounce turns
+                ' round there, so it raises with IsCompleted True. A tick that starts already at the
+                ' end only stops the timer.
                 If Me._rampIndex >= Me._ramp.Count - 1 Then
                     Me.tmrAnimation.Enabled = False
                     Return
                 Else
                     Me._rampIndex += 1
+                    If Me._rampIndex >= Me._ramp.Count - 1 AndAlso Not turnsRound Then Me.tmrAnimation.Enabled = False
                 End If
             Else
                 If Me._rampIndex = 0 Then
@@ -366,6 +378,7 @@ Namespace Forms.Controls.Internal
                     Return
                 Else
                     Me._rampIndex -= 1
+                    If Me._rampIndex = 0 AndAlso Not turnsRound Then Me.tmrAnimation.Enabled = False
                 End If
             End If
 

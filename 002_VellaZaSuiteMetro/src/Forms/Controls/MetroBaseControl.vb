@@ -76,8 +76,10 @@ Partial Public MustInherit Class MetroBaseControl
             ' again refreshes the colour. The colour-changed and subscription handlers rely on
             ' this.
             _backThemeColor = MetroBackend.GetThemedColor(_backTheme, Me.BackColor, Me.ForeColor)
+            _backThemeBrush.Dispose()
             _backThemeBrush = New SolidBrush(_backThemeColor)
             ' Pens take the width current at this moment. See PenWidth.
+            _backThemePen.Dispose()
             _backThemePen = New Pen(_backThemeColor, _penWidth)
             Invalidate()
             RaiseEvent BackThemeChanged(Me, New ThemeColorChangedEventArgs(oldTheme, _backTheme, oldColor, _backThemeColor))
@@ -100,7 +102,9 @@ Partial Public MustInherit Class MetroBaseControl
             Dim oldColor As Color = _foreThemeColor
             _foreTheme = value
             _foreThemeColor = MetroBackend.GetThemedColor(_foreTheme, Me.BackColor, Me.ForeColor)
+            _foreThemeBrush.Dispose()
             _foreThemeBrush = New SolidBrush(_foreThemeColor)
+            _foreThemePen.Dispose()
             _foreThemePen = New Pen(_foreThemeColor, _penWidth)
             Invalidate()
             RaiseEvent ForeThemeChanged(Me, New ThemeColorChangedEventArgs(oldTheme, _foreTheme, oldColor, _foreThemeColor))
@@ -178,13 +182,19 @@ Partial Public MustInherit Class MetroBaseControl
         ' FindForm returns Nothing before the control is on a form, so this test is then False.
         ' _metroForm keeps whatever it held before.
         If TypeOf FindForm() Is MetroForm Then
+            If handlersInstalled AndAlso FindForm() IsNot _metroForm Then
+                MetroBaseControl_HandleDestroyed(Me, EventArgs.Empty)
+            End If
             _metroForm = DirectCast(FindForm(), MetroForm)
-            AddHandler _metroForm.WindowActivityChanged, AddressOf MetroBaseControl_WindowActivityChanged
-            ' The dragger is added here only when dragging is allowed. _addedAsFormDragger records
-            ' it so HandleDestroyed removes only what was added.
-            If _allowFormDrag Then
-                _metroForm.AddFormDragger(Me)
-                _addedAsFormDragger = True
+            If Not handlersInstalled Then
+                AddHandler _metroForm.WindowActivityChanged, AddressOf MetroBaseControl_WindowActivityChanged
+                ' The dragger is added here only when dragging is allowed. _addedAsFormDragger records
+                ' it so HandleDestroyed removes only what was added.
+                If _allowFormDrag Then
+                    _metroForm.AddFormDragger(Me)
+                    _addedAsFormDragger = True
+                End If
+                handlersInstalled = True
             End If
         End If
     End Sub
@@ -194,12 +204,21 @@ Partial Public MustInherit Class MetroBaseControl
     ''' control.
     ''' </summary>
     Private Sub MetroBaseControl_HandleDestroyed(sender As Object, e As EventArgs) Handles Me.HandleDestroyed
-        If _metroForm IsNot Nothing Then
+        If _metroForm IsNot Nothing AndAlso handlersInstalled Then
             RemoveHandler _metroForm.WindowActivityChanged, AddressOf MetroBaseControl_WindowActivityChanged
             If _addedAsFormDragger Then
                 _metroForm.RemoveFormDragger(Me)
             End If
         End If
+        _addedAsFormDragger = False
+        handlersInstalled = False
+    End Sub
+
+    Private Sub MetroBaseControl_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
+        _backThemeBrush.Dispose()
+        _backThemePen.Dispose()
+        _foreThemeBrush.Dispose()
+        _foreThemePen.Dispose()
     End Sub
 
     Private Sub MetroBaseControl_BackColorChanged(sender As Object, e As EventArgs) Handles MyBase.BackColorChanged
@@ -244,21 +263,27 @@ Partial Public MustInherit Class MetroBaseControl
 #Region "Parent Form Setup"
 
     ''' <summary>
-    ''' This guards only InitialiseForParent, so repeated handle creation does not add its dragger
-    ''' and handler again.
+    ''' This guards both setup paths, so repeated handle creation or parent changes do not add the
+    ''' dragger and handler again.
     ''' </summary>
     Private handlersInstalled As Boolean
 
     Private Sub InitialiseForParent()
         Dim foundForm = Me.FindForm()
         If TypeOf foundForm Is MetroForm Then
+            If handlersInstalled AndAlso foundForm IsNot _metroForm Then
+                MetroBaseControl_HandleDestroyed(Me, EventArgs.Empty)
+            End If
             _metroForm = DirectCast(foundForm, MetroForm)
             If Not handlersInstalled Then
-                Me.MetroForm.AddFormDragger(Me)
+                If _allowFormDrag Then
+                    Me.MetroForm.AddFormDragger(Me)
+                    _addedAsFormDragger = True
+                End If
                 AddHandler _metroForm.WindowActivityChanged, AddressOf MetroBaseControl_WindowActivityChanged
-                RecreateColors()
                 handlersInstalled = True
             End If
+            RecreateColors()
         End If
     End Sub
 

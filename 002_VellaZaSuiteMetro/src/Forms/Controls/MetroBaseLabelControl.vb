@@ -134,6 +134,7 @@ Partial Public Class MetroBaseLabelControl
             ' Resolved from the current BackColor and ForeColor, so reassigning the same value
             ' refreshes the colour and brush.
             _themeForeColor = MetroBackend.GetThemedColor(_themeColor, Me.BackColor, Me.ForeColor)
+            If _themeForeColorBrush IsNot Nothing Then _themeForeColorBrush.Dispose()
             _themeForeColorBrush = New SolidBrush(_themeForeColor)
             Invalidate()
         End Set
@@ -160,12 +161,15 @@ Partial Public Class MetroBaseLabelControl
             If TypeOf containingForm Is MetroForm Then
 
                 _metroForm = DirectCast(Me.FindForm(), MetroForm)
-                AddHandler _metroForm.WindowActivityChanged, AddressOf MetroBaseLabelControl_WindowActivityChanged
-                If _allowFormDrag Then
-                    _metroForm.AddFormDragger(Me)
-                    _addedAsFormDragger = True
+                If Not handlersInstalled Then
+                    AddHandler _metroForm.WindowActivityChanged, AddressOf MetroBaseLabelControl_WindowActivityChanged
+                    If _allowFormDrag Then
+                        _metroForm.AddFormDragger(Me)
+                        _addedAsFormDragger = True
+                    End If
+                    handlersInstalled = True
                 End If
-            ElseIf TypeOf containingForm Is Form Then
+            ElseIf TypeOf containingForm Is Form AndAlso Not formEventsAlreadyAdded Then
 
                 _ParentForm = containingForm
                 AddHandler _ParentForm.Activated, AddressOf MetroForm_Activated
@@ -177,7 +181,7 @@ Partial Public Class MetroBaseLabelControl
     End Sub
 
     Private Sub MetroBaseLabelControl_HandleDestroyed(sender As Object, e As EventArgs) Handles Me.HandleDestroyed
-        ' Cleanup runs only if InitialiseForParent installed handlers. Resetting the flag lets a
+        ' Cleanup runs only if handlers were installed. Resetting the flag lets a
         ' later handle creation install them again.
         If _metroForm IsNot Nothing AndAlso handlersInstalled Then
             RemoveHandler _metroForm.WindowActivityChanged, AddressOf MetroBaseLabelControl_WindowActivityChanged
@@ -205,11 +209,11 @@ Partial Public Class MetroBaseLabelControl
             ' handlersInstalled keeps repeated handle creation from adding this dragger and
             ' handler twice.
             If Not handlersInstalled Then
-                Me.MetroForm.AddFormDragger(Me)
+                If _allowFormDrag Then Me.MetroForm.AddFormDragger(Me)
                 AddHandler _metroForm.WindowActivityChanged, AddressOf MetroBaseLabelControl_WindowActivityChanged
-                RecreateColors()
                 handlersInstalled = True
             End If
+            RecreateColors()
         End If
     End Sub
 #End Region

@@ -59,6 +59,11 @@ Public Class MetroSeparator
         MyBase.RecreateColors()
     End Sub
 
+    ' A new fore theme replaces the brush held above, so it is picked up again.
+    Private Sub MetroSeparator_ForeThemeChanged(sender As Object, e As ThemeColorChangedEventArgs) Handles Me.ForeThemeChanged
+        RecreateColors()
+    End Sub
+
 #End Region ' Methods | Publics
 
 End Class

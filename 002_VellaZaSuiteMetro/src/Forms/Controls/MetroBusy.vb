@@ -105,6 +105,7 @@ Namespace Forms.Controls
             End Get
             Set(value As Integer)
                 _segmentPadding = value
+                PopulateSegmentRects()
                 RedrawBackbuffer()
             End Set
         End Property
@@ -211,8 +212,10 @@ Namespace Forms.Controls
         End Property
         Public Overrides Sub RecreateColors()
             _segmentInactiveColor = MetroBackend.GetThemedColor(_segmentInactiveTheme, BackColor, ForeColor)
+            If hasStartedUp Then _segmentInactiveBrush.Dispose()
             _segmentInactiveBrush = New SolidBrush(_segmentInactiveColor)
             _segmentActiveColor = MetroBackend.GetThemedColor(_segmentActiveTheme, BackColor, ForeColor)
+            If hasStartedUp Then _segmentActiveBrush.Dispose()
             _segmentActiveBrush = New SolidBrush(_segmentActiveColor)
             RedrawBackbuffer()
             Invalidate()
@@ -230,6 +233,7 @@ Namespace Forms.Controls
             ' with.
             InvokePaintBackground(Me, e)
             e.Graphics.DrawImage(backBuffer, 0, 0, backBufferWidth, backBufferHeight)
+            MyBase.OnPaint(e)
         End Sub
         ''' <summary>
         ''' Only ForwardBounce uses this. Start does not reset it.
@@ -241,7 +245,7 @@ Namespace Forms.Controls
         ''' </summary>
         Private Sub tmrAnimate_Tick(sender As Object, e As EventArgs) Handles tmrAnimate.Tick
             If _direction = Directions.Forward OrElse _direction = Directions.ForwardOneShot Then
-                If _activeSegment < _segments - 1 Then
+                If _activeSegment < segmentRects.Count - 1 Then
                     _activeSegment += 1
                 Else
                     If _direction = Directions.ForwardOneShot Then
@@ -259,12 +263,12 @@ Namespace Forms.Controls
                         [Stop](True)
                         ActiveSegment = -1
                     Else
-                        _activeSegment = _segments - 1
+                        _activeSegment = segmentRects.Count - 1
                     End If
                 End If
             ElseIf _direction = Directions.ForwardBounce Then
                 If animatingForward Then
-                    If _activeSegment < _segments - 1 Then
+                    If _activeSegment < segmentRects.Count - 1 Then
                         _activeSegment += 1
                     Else
                         ' The step back happens on the same tick that reverses, so an end segment
@@ -283,7 +287,7 @@ Namespace Forms.Controls
             ElseIf _direction = Directions.Random Then
                 ' The upper bound of Random.Next is exclusive, so results run from 0 to _segments
                 ' - 1. The same segment can come up twice in a row.
-                _activeSegment = rnd.Next(0, _segments)
+                _activeSegment = rnd.Next(0, segmentRects.Count)
             End If
             RedrawBackbuffer()
         End Sub
@@ -297,7 +301,7 @@ Namespace Forms.Controls
             End If
             PopulateSegmentRects()
             If _direction = Directions.Backward OrElse _direction = Directions.BackwardOneShot Then
-                ActiveSegment = _segments - 1
+                ActiveSegment = segmentRects.Count - 1
             Else
                 ActiveSegment = 0
             End If
@@ -343,9 +347,13 @@ Namespace Forms.Controls
         Private Sub RedrawBackbuffer()
             ' Segment rectangles depend on Width and Height, so they are rebuilt whenever the
             ' buffer size changes.
+            If Width = 0 OrElse Height = 0 Then
+                Return
+            End If
             If backBuffer Is Nothing OrElse backBufferWidth <> Width OrElse backBufferHeight <> Height Then
                 backBufferWidth = Width
                 backBufferHeight = Height
+                If backBuffer IsNot Nothing Then backBuffer.Dispose()
                 backBuffer = New Bitmap(backBufferWidth, backBufferHeight, Imaging.PixelFormat.Format32bppPArgb)
                 PopulateSegmentRects()
             End If

@@ -110,9 +110,7 @@ Partial Public Class MetroButton
 
     ''' <summary>
     ''' Space is routed through the mouse handlers so a keyboard press shows the pressed look, just
-    ''' like the mouse. The synthetic event sits at (0,0). With no split side, buttonRect starts at
-    ''' x = 1, so that point is outside it and the release goes to OnClick instead of the declared
-    ''' Click.
+    ''' like the mouse. The synthetic event sits at (0,0). The release is handled in OnKeyUp.
     ''' </summary>
     Protected Overrides Sub OnKeyDown(kevent As KeyEventArgs)
         If kevent.KeyCode = Keys.Space Then
@@ -122,12 +120,15 @@ Partial Public Class MetroButton
     End Sub
 
     ''' <summary>
-    ''' The Space release takes the same path as a mouse release, including the region check at
-    ''' (0,0) described for key down.
+    ''' The Space release restores the hover look and raises the declared Click. The base call
+    ''' raises the inherited Control.Click.
     ''' </summary>
     Protected Overrides Sub OnKeyUp(kevent As KeyEventArgs)
         If kevent.KeyCode = Keys.Space Then
-            MetroButton_MouseUp(Me, New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
+            If mouseIsInsideOf = Locations.Button Then activeControlBrush = defaultHighlightedBrush
+            If mouseIsInsideOf = Locations.Split Then activeSplitButtonControlBrush = defaultHighlightedBrush
+            Invalidate()
+            RaiseEvent Click(Me, EventArgs.Empty)
         End If
 
         MyBase.OnKeyUp(kevent)
@@ -153,9 +154,10 @@ Partial Public Class MetroButton
     Private Sub MetroButton_HandleDestroyed(sender As Object, e As EventArgs) Handles Me.HandleDestroyed
         ' Form handlers are detached when the handle goes away, and the flag is cleared so a later
         ' attach can subscribe again.
-        If formEventsAlreadyAdded = True AndAlso ParentForm IsNot Nothing Then
-            RemoveHandler ParentForm.Activated, AddressOf MetroForm_Activated
-            RemoveHandler ParentForm.Deactivate, AddressOf MetroForm_Deactivate
+        Dim attachedForm As Form = If(ParentForm, _metroForm)
+        If formEventsAlreadyAdded = True AndAlso attachedForm IsNot Nothing Then
+            RemoveHandler attachedForm.Activated, AddressOf MetroForm_Activated
+            RemoveHandler attachedForm.Deactivate, AddressOf MetroForm_Deactivate
             formEventsAlreadyAdded = False
         End If
     End Sub
@@ -166,9 +168,11 @@ Partial Public Class MetroButton
             _metroForm = DirectCast(frmToAttach, MetroForm)
             MetroForm.AddFormDragger(Me)
 
-            AddHandler frmToAttach.Activated, AddressOf MetroForm_Activated
-            AddHandler frmToAttach.Deactivate, AddressOf MetroForm_Deactivate
-            formEventsAlreadyAdded = True
+            If formEventsAlreadyAdded = False Then
+                AddHandler frmToAttach.Activated, AddressOf MetroForm_Activated
+                AddHandler frmToAttach.Deactivate, AddressOf MetroForm_Deactivate
+                formEventsAlreadyAdded = True
+            End If
         ElseIf frmToAttach IsNot Nothing Then
             ' This flag keeps a plain form's Activated and Deactivate from being subscribed twice
             ' on repeated parent changes.
@@ -239,7 +243,7 @@ Partial Public Class MetroButton
             Invalidate()
 
             ' A release only counts as a click if the pointer is still inside the same region
-            ' where it entered. Otherwise the code falls back to OnClick, which raises the
+            ' where it entered. Otherwise a release inside the control falls back to OnClick, which raises the
             ' inherited Control.Click and not the Click event declared in this class.
             If mouseIsInsideOf = Locations.Split AndAlso splitRect.Contains(e.Location) Then
                 RaiseEvent SplitButtonClick(Me, EventArgs.Empty)
@@ -252,7 +256,7 @@ Partial Public Class MetroButton
                 End If
             ElseIf mouseIsInsideOf = Locations.Button AndAlso buttonRect.Contains(e.Location) Then
                 RaiseEvent Click(Me, EventArgs.Empty)
-            Else
+            ElseIf ClientRectangle.Contains(e.Location) Then
                 OnClick(e)
             End If
         End If
@@ -316,7 +320,7 @@ Partial Public Class MetroButton
                 Exit Select
         End Select
 
-        textRect = New Rectangle(buttonRect.X + _textPadding.Left + (If(_splitSide = MetroBaseControl.Sides.Left, -13, 0)), buttonRect.Y + _textPadding.Top, buttonRect.Right - _textPadding.Right, buttonRect.Bottom - _textPadding.Bottom)
+        textRect = New Rectangle(buttonRect.X + _textPadding.Left + (If(_splitSide = MetroBaseControl.Sides.Left, -13, 0)), buttonRect.Y + _textPadding.Top, buttonRect.Width - _textPadding.Left - _textPadding.Right, buttonRect.Height - _textPadding.Top - _textPadding.Bottom)
 
         ' Without a split side, splitRect is empty and no split fill is drawn.
         If Not splitRect.Equals(Rectangle.Empty) Then
@@ -361,7 +365,7 @@ Partial Public Class MetroButton
                     imageY = buttonRect.Height \ 2 - _imageProcessedHeight \ 2 + _imagePadding.Top - _imagePadding.Bottom + 1
                     Exit Select
                 Case ContentAlignment.MiddleRight
-                    imageX = buttonRect.Width - _imageProcessedWidth - 1 + _imagePadding.Left
+                    imageX = buttonRect.Width - _imageProcessedWidth - 1 - _imagePadding.Right
                     imageY = buttonRect.Height \ 2 - _imageProcessedHeight \ 2
                     Exit Select
                 Case ContentAlignment.BottomLeft
@@ -370,7 +374,7 @@ Partial Public Class MetroButton
                     Exit Select
                 Case ContentAlignment.BottomCenter
                     imageX = buttonRect.Width \ 2 - _imageProcessedWidth \ 2 + _imagePadding.Left
-                    imageY = buttonRect.Height - _imageProcessedHeight - 1 + _imagePadding.Bottom - _imagePadding.Bottom
+                    imageY = buttonRect.Height - _imageProcessedHeight - 1 + _imagePadding.Top - _imagePadding.Bottom
                     Exit Select
                 Case ContentAlignment.BottomRight
                     imageX = buttonRect.Width - _imageProcessedWidth - 1 + _imagePadding.Left - _imagePadding.Right
@@ -484,6 +488,8 @@ Partial Public Class MetroButton
             ' The inactive and disabled variants are built once here, so painting only swaps
             ' references. Nothing clears every size to 0 and leaves no variant, so the image step
             ' in OnPaint is skipped.
+            If _imageFormInactive IsNot Nothing Then _imageFormInactive.Dispose()
+            If _imageDisabled IsNot Nothing Then _imageDisabled.Dispose()
             _image = value
             If _image IsNot Nothing Then
                 _imageWidth = _image.Width

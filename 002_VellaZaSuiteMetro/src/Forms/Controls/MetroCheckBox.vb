@@ -20,6 +20,7 @@ Public Class MetroCheckBox
     Private mouseHoveringOut As Boolean
     Private mouseHoveringClicked As Boolean
     Private hoverBrush As Brush
+    Private clearedBrush As SolidBrush
     Private _metroForm As MetroForm
     Private _ParentForm As Form
     Private _enabled As Boolean = True
@@ -303,10 +304,15 @@ Public Class MetroCheckBox
         If frm IsNot Nothing Then
             If TypeOf frm Is MetroForm Then
                 _metroForm = DirectCast(FindForm, MetroForm)
+                RemoveHandler _metroForm.WindowActivityChanged, AddressOf MetroForm_WindowActivityChanged
                 AddHandler _metroForm.WindowActivityChanged, AddressOf MetroForm_WindowActivityChanged
+                formEventsAlreadyAdded = True
+                RecreateColors()
             Else
                 If TypeOf frm Is Form Then
                     _ParentForm = frm
+                    RemoveHandler _ParentForm.Activated, AddressOf ParentForm_Activated
+                    RemoveHandler _ParentForm.Deactivate, AddressOf ParentForm_Deactivated
                     AddHandler _ParentForm.Activated, AddressOf ParentForm_Activated
                     AddHandler _ParentForm.Deactivate, AddressOf ParentForm_Deactivated
                     formEventsAlreadyAdded = True
@@ -327,7 +333,9 @@ Public Class MetroCheckBox
             ' This flag makes the next MouseLeave skip the backward fade, since the box was
             ' already cleared here.
             mouseHoveringClicked = True
-            hoverBrush = New SolidBrush(BackColor)
+            If clearedBrush Is Nothing Then clearedBrush = New SolidBrush(BackColor)
+            clearedBrush.Color = BackColor
+            hoverBrush = clearedBrush
             Invalidate()
         End If
     End Sub

@@ -70,8 +70,9 @@ Partial Public Class MetroFooter
     End Sub
 
     Protected Overrides Sub OnPaint(e As PaintEventArgs)
-        ' Base painting is skipped, so the whole surface is only the theme colour.
+        ' The whole surface is the theme colour; the base then only raises Paint.
         e.Graphics.Clear(_themeForeColor)
+        MyBase.OnPaint(e)
     End Sub
 
 #End Region
@@ -88,7 +89,7 @@ Partial Public Class MetroFooter
             MetroForm.AddFormDragger(Me)
             AddHandler _metroForm.Activated, AddressOf Form_Activated
             AddHandler _metroForm.Deactivate, AddressOf Form_Deactivated
-            AddHandler _metroForm.FormClosing, AddressOf Form_Closing
+            AddHandler _metroForm.FormClosed, AddressOf Form_Closed
         End If
     End Sub
 
@@ -107,6 +108,17 @@ Partial Public Class MetroFooter
         RemoveHandler _metroForm.Activated, AddressOf Form_Activated
         RemoveHandler _metroForm.Deactivate, AddressOf Form_Deactivated
         RemoveHandler _metroForm.FormClosing, AddressOf Form_Closing
+    End Sub
+
+    Private Sub Form_Closed(sender As Object, e As FormClosedEventArgs)
+        RemoveHandler _metroForm.Activated, AddressOf Form_Activated
+        RemoveHandler _metroForm.Deactivate, AddressOf Form_Deactivated
+        RemoveHandler _metroForm.FormClosed, AddressOf Form_Closed
+    End Sub
+
+    Private Sub MetroFooter_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
+        _themeForeColorBrush?.Dispose()
+        _themeForeColorBrush = Nothing
     End Sub
 
     Private Sub _buttonOkay_Click(sender As Object, e As EventArgs) Handles _buttonOkay.Click
@@ -219,6 +231,7 @@ Partial Public Class MetroFooter
             ' Reads BackColor and ForeColor only now, so later changes to them show only after
             ' ThemeColor or SetAccents runs again.
             _themeForeColor = GetThemedColor(_themeColor, BackColor, ForeColor)
+            _themeForeColorBrush?.Dispose()
             _themeForeColorBrush = New SolidBrush(_themeForeColor)
         End Set
     End Property
@@ -236,10 +249,10 @@ Partial Public Class MetroFooter
 
             _buttonOkay.Text = _buttonOkayText
 
-            ' Re-lays out only when visibility would flip. Changing between two non-empty texts
+            ' Re-lays out when the button may need showing or hiding. Changing between two non-empty texts
             ' leaves positions unchanged.
             If (_buttonOkayText.IsNotEmpty() AndAlso Not _buttonOkay.Visible) _
-            OrElse (_buttonOkayText.IsEmpty() AndAlso _buttonOkay.Visible) Then
+            OrElse _buttonOkayText.IsEmpty() Then
                 RecalculateButtons()
             End If
         End Set
@@ -259,7 +272,7 @@ Partial Public Class MetroFooter
             _buttonCancel.Text = _buttonCancelText
 
             If (_buttonCancelText.IsNotEmpty() AndAlso Not _buttonCancel.Visible) _
-            OrElse (_buttonCancelText.IsEmpty() AndAlso _buttonCancel.Visible) Then
+            OrElse _buttonCancelText.IsEmpty() Then
                 RecalculateButtons()
             End If
         End Set
@@ -279,7 +292,7 @@ Partial Public Class MetroFooter
             _buttonAuxillary.Text = _buttonAuxillaryText
 
             If (_buttonAuxillaryText.IsNotEmpty() AndAlso Not _buttonAuxillary.Visible) _
-            OrElse (_buttonAuxillaryText.IsEmpty() AndAlso _buttonAuxillary.Visible) Then
+            OrElse _buttonAuxillaryText.IsEmpty() Then
                 RecalculateButtons()
             End If
         End Set

@@ -86,6 +86,7 @@ Partial Public Class MetroGroupBox
         If TypeOf FindForm() Is MetroForm Then
             _metroForm = CType(FindForm(), MetroForm)
             MetroForm.AddFormDragger(Me)
+            RemoveHandler _metroForm.WindowActivityChanged, AddressOf MetroGroupBox_WindowActivityChanged
             AddHandler _metroForm.WindowActivityChanged, AddressOf MetroGroupBox_WindowActivityChanged
         End If
     End Sub
@@ -105,7 +106,7 @@ Partial Public Class MetroGroupBox
     End Sub
 
     Private Sub Subscription_PropertyChanged(e As MetroBackend.PropertyChangedEventArgs) Handles Subscription.PropertyChanged
-        Recalculate()
+        ThemeColor = _themeColor
         Invalidate()
     End Sub
 

@@ -62,7 +62,7 @@ Namespace Forms.Controls
             ' change HeaderSize.
             Font = ActiveTheme.Fonts.Header3
 
-            activeColorBrush = New SolidBrush(ActiveTheme.Colors.Accent)
+            activeColorBrush = ActiveTheme.Brushes.Accent
 
             RecreateColors()
         End Sub

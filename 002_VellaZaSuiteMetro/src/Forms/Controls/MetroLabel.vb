@@ -110,9 +110,9 @@ Namespace Forms.Controls
                 Dim textLeft As Integer = e.ClipRectangle.Left
                 Dim textTop As Integer = e.ClipRectangle.Top
 
-                ' Layout is against e.ClipRectangle, the area being repainted, so alignment is
-                ' relative to that area; Invalidate() with no arguments repaints the whole client.
-                TextRenderer.DrawText(e.Graphics, Text, Font, e.ClipRectangle, textForeColor, If(_ignoreTextFlags, textFlagsComputed, _textFlags))
+                ' Layout is against ClientRectangle, so alignment is relative to the whole client
+                ' even when only part of it is being repainted.
+                TextRenderer.DrawText(e.Graphics, Text, Font, ClientRectangle, textForeColor, If(_ignoreTextFlags, textFlagsComputed, _textFlags))
             End If
         End Sub
 

@@ -71,7 +71,7 @@ Namespace Forms.Controls
 
             Font = ActiveTheme.Fonts.Body
 
-            activeColorBrush = New SolidBrush(ActiveTheme.Colors.Accent)
+            activeColorBrush = ActiveTheme.Brushes.Accent
 
             RecreateColors()
         End Sub
@@ -280,6 +280,7 @@ Namespace Forms.Controls
 
                 ' The inactive variant is built once per assignment, not on each deactivation; it
                 ' is Nothing when the image is cleared.
+                If _imageInactive IsNot Nothing Then _imageInactive.Dispose()
                 _imageInactive = If(_image IsNot Nothing, Utility.Image.SetOpacitySaturationBrightness(value, 1.0F, 0.0F, 1.0F), Nothing)
                 _imageInactiveWidth = _imageWidth
                 _imageInactiveHeight = _imageHeight
@@ -293,11 +294,12 @@ Namespace Forms.Controls
         End Sub
 
         Private Sub MetroLinkLabel_HandleDestroyed(ByVal sender As Object, ByVal e As EventArgs) Handles Me.HandleDestroyed
-            If formEventsAlreadyAdded AndAlso Me.ParentForm IsNot Nothing Then
+            Dim frm As Form = If(_metroForm IsNot Nothing, DirectCast(_metroForm, Form), Me.ParentForm)
+            If formEventsAlreadyAdded AndAlso frm IsNot Nothing Then
                 ' A new delegate still removes the one added earlier, because delegates to the
                 ' same method on the same instance compare equal.
-                RemoveHandler Me.ParentForm.Activated, New EventHandler(AddressOf MetroForm_Activated)
-                RemoveHandler Me.ParentForm.Deactivate, New EventHandler(AddressOf MetroForm_Deactivate)
+                RemoveHandler frm.Activated, New EventHandler(AddressOf MetroForm_Activated)
+                RemoveHandler frm.Deactivate, New EventHandler(AddressOf MetroForm_Deactivate)
                 formEventsAlreadyAdded = False
             End If
         End Sub
@@ -306,7 +308,7 @@ Namespace Forms.Controls
             ' FindForm walks up the parent chain and returns Nothing while the control is not yet
             ' on a form.
             Dim frm As Form = Me.FindForm()
-            If TypeOf frm Is MetroForm Then
+            If TypeOf frm Is MetroForm AndAlso Not formEventsAlreadyAdded Then
                 _metroForm = DirectCast(frm, MetroForm)
                 Me.MetroForm.AddFormDragger(Me)
                 AddHandler frm.Activated, New EventHandler(AddressOf MetroForm_Activated)

@@ -86,9 +86,13 @@ Public Class MetroListView
     Public Function RemoveItem(item As MetroListViewItem) As Boolean
         ' An item not in the list gives False. With duplicates only the first match is removed.
         If Not _items.Contains(item) Then Return False
+        If item._backColorBrush IsNot Brushes.Transparent Then item._backColorBrush.Dispose()
         Return _items.Remove(item)
     End Function
     Public Sub ClearItems()
+        For Each i As MetroListViewItem In _items
+            If i._backColorBrush IsNot Brushes.Transparent Then i._backColorBrush.Dispose()
+        Next
         _items.Clear()
     End Sub
 
@@ -106,7 +110,7 @@ Public Class MetroListView
         Next
 
         ' The scroll range covers the summed row heights, so AutoScroll can reach the last row.
-        AutoScrollMinSize = New Size(Width, yPos)
+        AutoScrollMinSize = New Size(0, yPos)
     End Sub
 
     ''' <summary>
@@ -149,6 +153,7 @@ Public Class MetroListView
             End Get
             Set(value As Color)
                 _backColor = value
+                If _backColorBrush IsNot Brushes.Transparent Then _backColorBrush.Dispose()
                 _backColorBrush = New SolidBrush(_backColor)
             End Set
         End Property

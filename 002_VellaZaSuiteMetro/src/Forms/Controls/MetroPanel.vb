@@ -39,6 +39,7 @@ Public Partial Class MetroPanel
     <Newtonsoft.Json.JsonIgnore>
     <ComponentModel.DesignerSerializationVisibility(ComponentModel.DesignerSerializationVisibility.Hidden)>
     Private _backgroundImageProcessed As Image
+    Private _backgroundImageProcessedOwned As Boolean
     ''' <summary>
     ''' The BackgroundImage override keeps the image here and never passes it to the base, so only
     ''' OnPaint draws it.
@@ -120,6 +121,7 @@ Public Partial Class MetroPanel
             Dim oBC = _backThemeColor
             _backTheme = value
             _backThemeColor = MetroBackend.GetThemedColor(_backTheme, BackColor, ForeColor)
+            If _backThemeBrush IsNot Nothing Then _backThemeBrush.Dispose()
             _backThemeBrush = New SolidBrush(_backThemeColor)
             Invalidate()
             ' Raised on every assignment, even when the value is the same.
@@ -244,6 +246,7 @@ Public Partial Class MetroPanel
         ' The image is drawn at its own size at the computed position. It is not scaled to fit the
         ' panel.
         If _backgroundImageProcessed IsNot Nothing Then e.Graphics.DrawImage(_backgroundImageProcessed, _backgroundImagePosition.X, _backgroundImagePosition.Y, _backgroundRectangle.Width, _backgroundRectangle.Height)
+        MyBase.OnPaint(e)
     End Sub
 
     Private Sub MetroPanel_HandleCreated(sender As Object, e As EventArgs) Handles Me.HandleCreated
@@ -287,11 +290,14 @@ Public Partial Class MetroPanel
     Private Sub ProcessImage()
         ' Values of 1 or more show the source unchanged. Opacity 1, saturation 1 and brightness
         ' 1.2 display the original image.
+        If _backgroundImageProcessedOwned AndAlso _backgroundImageProcessed IsNot Nothing Then _backgroundImageProcessed.Dispose()
         If _backgroundImage IsNot Nothing AndAlso (_backgroundImageOpacity < 1! OrElse _backgroundImageSaturation < 1! OrElse _backgroundImageBrightness < 1!) Then
             _backgroundImageProcessed = Utility.Image.SetOpacitySaturationBrightness(_backgroundImage, _backgroundImageOpacity, _backgroundImageSaturation, _backgroundImageBrightness)
+            _backgroundImageProcessedOwned = _backgroundImageProcessed IsNot _backgroundImage
         Else
             ' The processed image can be the same instance as _backgroundImage.
             _backgroundImageProcessed = _backgroundImage
+            _backgroundImageProcessedOwned = False
         End If
     End Sub
 End Class

@@ -138,7 +138,7 @@ Public Class MetroPictureBox
         ' A Transparent BackColor skips the clear, so the parent shows through. Otherwise the
         ' theme colour is used, not BackColor.
         If Not BackColor.Equals(Color.Transparent) Then e.Graphics.Clear(_backThemeColor)
-        If _image Is Nothing Then Exit Sub
+        If _image Is Nothing Then MyBase.OnPaint(e) : Exit Sub
 
         Dim img As Image
         ' An inactive form takes precedence: a disabled control on an inactive form shows the
@@ -154,12 +154,16 @@ Public Class MetroPictureBox
         ' The image is drawn at the top-left at its processed size. It is not scaled to the
         ' control.
         e.Graphics.DrawImage(img, 0, 0, _imageProcessedWidth, _imageProcessedHeight)
+        MyBase.OnPaint(e)
     End Sub
 
     Private Sub ProcessImages()
         ' Clearing the image keeps the old versions, but OnPaint exits before it uses them.
         If _image Is Nothing Then Exit Sub
 
+        If _imageProcessed IsNot Nothing AndAlso _imageProcessed IsNot _image Then _imageProcessed.Dispose()
+        If _imageProcessedDisabled IsNot Nothing AndAlso _imageProcessedDisabled IsNot _image Then _imageProcessedDisabled.Dispose()
+        If _imageProcessedFormInactive IsNot Nothing AndAlso _imageProcessedFormInactive IsNot _image Then _imageProcessedFormInactive.Dispose()
         _imageProcessed = Utility.Image.SetOpacitySaturationBrightness(_image, _imageOpacity, _imageSaturation, _imageBrightness)
         _imageProcessedWidth = _imageProcessed.Width
         _imageProcessedHeight = _imageProcessed.Height

@@ -116,6 +116,7 @@ Public Class MetroRadioButton
             _metroForm = CType(FindForm(), MetroForm)
             _metroForm.AddFormDragger(Me)
             AddHandler _metroForm.WindowActivityChanged, New MetroForm.WindowActivityChangedEventHandler(AddressOf MetroRadioButton_WindowActivityChanged)
+            RecreateColors()
         End If
     End Sub
 

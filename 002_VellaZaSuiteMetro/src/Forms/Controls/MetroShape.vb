@@ -73,6 +73,7 @@ Public Class MetroShape
         End Get
         Set(value As Color)
             _fillColor = value
+            If _fillBrush IsNot Brushes.Transparent Then _fillBrush.Dispose()
             _fillBrush = New SolidBrush(_fillColor)
             RecreateBackBuffer(invalidateControl:=True)
         End Set
@@ -107,6 +108,7 @@ Public Class MetroShape
         End Get
         Set(value As Integer)
             _indicatorWidth = value
+            CalculateIndicatorPosition()
             ' Settings that only affect the dot skip the rebuild while the dot is hidden.
             If _showIndicator Then RecreateBackBuffer(invalidateControl:=True)
         End Set
@@ -119,6 +121,7 @@ Public Class MetroShape
         End Get
         Set(value As Color)
             _indicatorColor = value
+            _indicatorBrush.Dispose()
             _indicatorBrush = New SolidBrush(_indicatorColor)
             RecreateBackBuffer(invalidateControl:=True)
         End Set
@@ -173,17 +176,23 @@ Public Class MetroShape
     End Property
 
     Private Sub RecreateBackBuffer(Optional invalidateControl As Boolean = False)
-        ' The bitmap is only reallocated when the size changes. A zero width or height makes the
-        ' Bitmap constructor throw.
+        ' The bitmap is only reallocated when the size changes. A zero width or height would make
+        ' the Bitmap constructor throw, so nothing is rebuilt then.
+        If Width <= 0 OrElse Height <= 0 Then Return
         If backBuffer Is Nothing OrElse backBufferWidth <> Width OrElse backBufferHeight <> Height Then
             backBufferWidth = Width
             backBufferHeight = Height
+            If backBuffer IsNot Nothing Then backBuffer.Dispose()
             backBuffer = New Bitmap(backBufferWidth, backBufferHeight, Imaging.PixelFormat.Format32bppPArgb)
+            CalculateIndicatorPosition()
         End If
 
-        ' Shapes.None draws and clears nothing, so the previous contents of the buffer stay
-        ' visible.
+        ' Shapes.None draws nothing and only clears the buffer.
         Select Case _shape
+            Case Shapes.None
+                Using G As Graphics = Graphics.FromImage(backBuffer)
+                    G.Clear(BackColor)
+                End Using
             Case Shapes.Line
                 Recreate_Line()
             Case Shapes.Circle
@@ -244,10 +253,10 @@ Public Class MetroShape
 
     ''' <summary>
     ''' Only the range uses the minimum; the value itself is not offset by it. Maximum equal to
-    ''' minimum makes the divisor zero, the float result is infinite, and CInt throws
-    ''' OverflowException.
+    ''' minimum would make the divisor zero, so the previous position is kept.
     ''' </summary>
     Private Sub CalculateIndicatorPosition()
+        If _indicatorMaximumValue = _indicatorMinimumValue Then Return
         ' Example: value 50, range 0 to 100, buffer width 200 and dot width 8 give indicatorX =
         ' 100 - 8 = 92.
         indicatorX = CInt(_indicatorHorizontalValue * 1.0F / (_indicatorMaximumValue - _indicatorMinimumValue) * backBufferWidth) - _indicatorWidth

@@ -121,7 +121,10 @@ Partial Public Class Tabber
 
             ' A handler that sets Cancel stops the change here, before the field, the layout, the
             ' host panel or the watermark are touched.
-            If e.Cancel Then Exit Property
+            If e.Cancel Then
+                Me.tabChangeReason = ChangeReasons.Unknown
+                Exit Property
+            End If
 
             Me._selectedTab = value
             Me.Recalculate(True)
@@ -215,7 +218,7 @@ Partial Public Class Tabber
         Set(ByVal value As Image)
             ' The control disposes the images it holds whenever a new one is assigned, so an image
             ' passed in here must not be shared with other users.
-            If Me._image IsNot Nothing Then Me._image.Dispose()
+            If Me._image IsNot Nothing AndAlso Me._image IsNot value Then Me._image.Dispose()
             If Me._imageHover IsNot Nothing Then Me._imageHover.Dispose()
 
             Me._image = value
@@ -261,6 +264,7 @@ Partial Public Class Tabber
             MyBase.ForeColor = value
             Me._foreColor = value
             ' A new brush is made for each colour, and only the Zune styles draw text with it.
+            If Me._foreBrush IsNot SystemBrushes.ControlText Then Me._foreBrush.Dispose()
             Me._foreBrush = New SolidBrush(Me._foreColor)
             Me.Recalculate(True)
         End Set
@@ -368,6 +372,8 @@ Partial Public Class Tabber
     Private Sub Tabber_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
         ' This mirrors the DesignMode-guarded AddHandler in the constructor.
         If Not Me.DesignMode Then RemoveHandler _tabs.CollectionChanged, AddressOf Tab_CollectionChanged
+        If Me._foreBrush IsNot SystemBrushes.ControlText Then Me._foreBrush.Dispose()
+        If Me.buffer IsNot Nothing Then Me.buffer.Dispose()
     End Sub
 
     Private Sub Tabber_DragOver(sender As Object, e As DragEventArgs) Handles Me.DragOver
@@ -512,9 +518,9 @@ Partial Public Class Tabber
         ' disabled.
         If Me.SelectedTab Is Nothing AndAlso Me.Tabs.Count > 0 Then
             Me.SelectedTab = Me.Tabs(0)
-        ElseIf e.Delta <= 100 Then
+        ElseIf e.Delta < 0 Then
             Me.SelectNextTab()
-        Else
+        ElseIf e.Delta > 0 Then
             Me.SelectPreviousTab()
         End If
     End Sub
@@ -619,9 +625,11 @@ Partial Public Class Tabber
         Dim n As Integer = Me.Tabs.IndexOf(Me.SelectedTab) - 1
         If n < 0 Then Exit Sub
 
-        ' Only the single tab just before the current one is checked. If it is hidden or disabled,
-        ' the one before that is taken without a further check.
-        If Not Me.Tabs.Item(n).IsEnabled OrElse Not Me.Tabs.Item(n).IsVisible Then n -= 1
+        ' Hidden or disabled tabs before the current one are skipped until an enabled, visible
+        ' tab is found.
+        Do While n >= 0 AndAlso (Not Me.Tabs.Item(n).IsEnabled OrElse Not Me.Tabs.Item(n).IsVisible)
+            n -= 1
+        Loop
         If n < 0 Then Exit Sub
 
         Me.SelectedTab = Me.Tabs.Item(n)

@@ -306,6 +306,7 @@ Public Class MetroForm
 #Region "Watermark"
 
     Private _watermarkImage, _watermarkImageProcessed As Image
+    Private _watermarkImageProcessedOwned As Boolean
     Private _watermarkImageOpacity As Single = 1.0F
     Private _watermarkImageBrightness As Single = 1.0F
     Private _watermarkImageSaturation As Single = 1.0F
@@ -396,7 +397,9 @@ Public Class MetroForm
 
     Private Sub ProcessWatermarkImage()
         ' As in TabberPanel, only factors below 1 are applied; otherwise the image is drawn as it is.
-        If _watermarkImage IsNot Nothing AndAlso (_watermarkImageOpacity < 1 OrElse _watermarkImageSaturation < 1 OrElse _watermarkImageBrightness < 1) Then
+        If _watermarkImageProcessedOwned Then _watermarkImageProcessed.Dispose()
+        _watermarkImageProcessedOwned = _watermarkImage IsNot Nothing AndAlso (_watermarkImageOpacity < 1 OrElse _watermarkImageSaturation < 1 OrElse _watermarkImageBrightness < 1)
+        If _watermarkImageProcessedOwned Then
             _watermarkImageProcessed = Utility.Image.SetOpacitySaturationBrightness(_watermarkImage, _watermarkImageOpacity, _watermarkImageSaturation, _watermarkImageBrightness)
         Else
             _watermarkImageProcessed = _watermarkImage

@@ -80,6 +80,7 @@ Public Class TabberPanel
 #Region "Image Handler"
 
     Private _watermarkImage, _watermarkImageProcessed As Image
+    Private _watermarkImageProcessedOwned As Boolean
     Private _watermarkImageOpacity As Single = 1.0F
     Private _watermarkImageBrightness As Single = 1.0F
     Private _watermarkImageSaturation As Single = 1.0F
@@ -208,12 +209,26 @@ Public Class TabberPanel
     Private Sub ProcessImage()
         ' Processing only runs when a factor is below 1. A value above 1 alone, such as brightness
         ' 1.5 with the others at 1, leaves the image unprocessed.
+        ReleaseProcessedImage()
         If _watermarkImage IsNot Nothing AndAlso (_watermarkImageOpacity < 1 OrElse _watermarkImageSaturation < 1 OrElse _watermarkImageBrightness < 1) Then
             _watermarkImageProcessed = Utility.Image.SetOpacitySaturationBrightness(_watermarkImage, _watermarkImageOpacity, _watermarkImageSaturation, _watermarkImageBrightness)
+            _watermarkImageProcessedOwned = True
         Else
             ' The original Image instance is shared and not copied.
             _watermarkImageProcessed = _watermarkImage
         End If
+    End Sub
+
+    Private Sub ReleaseProcessedImage()
+        If _watermarkImageProcessedOwned AndAlso _watermarkImageProcessed IsNot Nothing Then
+            _watermarkImageProcessed.Dispose()
+        End If
+        _watermarkImageProcessed = Nothing
+        _watermarkImageProcessedOwned = False
+    End Sub
+
+    Private Sub TabberPanel_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
+        ReleaseProcessedImage()
     End Sub
 
 End Class

@@ -146,6 +146,13 @@ Public Class WindowSizer
         End If
     End Sub
 
+    Private Sub WindowSizer_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
+        If Me.gripBitmap IsNot Nothing Then
+            Me.gripBitmap.Dispose()
+            Me.gripBitmap = Nothing
+        End If
+    End Sub
+
     Protected Overrides Sub OnPaint(e As PaintEventArgs)
         If Me._showSizingGrip Then
             ' The grip is drawn only for the bottom-right corner, at the control's top-left

@@ -44,6 +44,7 @@ Namespace Themes
                 ' a new run begins from the colour the previous run had reached rather than
                 ' jumping.
                 accentRamp.StopAnimation()
+                accentRamp.Steps = steps
             End If
 
             With accentRamp
@@ -64,10 +65,13 @@ Namespace Themes
 
         ''' <summary>
         ''' This applies the system accent at once through the Accent setter, with no animation. It
-        ''' leaves any running ramp alone, so that ramp's next ColorChanging event sets Accent
+        ''' stops any running ramp first, so that ramp's next ColorChanging event cannot set Accent
         ''' again.
         ''' </summary>
         Public Sub ResetAccentColor()
+            If accentRamp IsNot Nothing Then
+                accentRamp.StopAnimation()
+            End If
             Colors.Accent = Colors.AccentSystem
         End Sub
 

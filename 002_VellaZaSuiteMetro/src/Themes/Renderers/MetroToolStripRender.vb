@@ -143,7 +143,7 @@ Namespace Themes.Renderers
 #End Region
 
         Protected Overrides Sub OnRenderDropDownButtonBackground(e As System.Windows.Forms.ToolStripItemRenderEventArgs)
-            e.Graphics.Clear(Color.Black)
+            MyBase.OnRenderDropDownButtonBackground(e)
         End Sub
 
         ''' <summary>

@@ -210,7 +210,7 @@ Namespace Utility
         ''' </summary>
         Public Shared ReadOnly Property IsThemingEnabled As Boolean?
             Get
-                If Not _isWindowsVistaOrAbove Then
+                If Not IsWindowsVistaOrAbove.Value Then
                     Return False
                 Else
                     If Not _isThemingEnabled.HasValue Then

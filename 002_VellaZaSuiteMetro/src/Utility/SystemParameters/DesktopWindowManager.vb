@@ -51,6 +51,7 @@ Namespace Utility.SystemParameters
 
         Private Shared Sub GetProperties()
             GetPropertiesFromRegistry()
+            _computedColor = BlendColor(_colorizationColor, _decolorizationColor, 100 - _colorizationColorBalance)
             ' This flag is set even when the registry read failed, so a failure is not retried
             ' until RefreshProperties is called.
             propertiesPopulated = True
@@ -67,6 +68,7 @@ Namespace Utility.SystemParameters
                 _isAeroPeekEnabled = Convert.ToBoolean(dwmKey.GetValue("EnableAeroPeek"))
                 _isWindowColorizationEnabled = Convert.ToBoolean(dwmKey.GetValue("EnableWindowColorization"))
                 _isAlwaysHibernateThumbnailsEnabled = Convert.ToBoolean(dwmKey.GetValue("AlwaysHibernateThumbnails"))
+                _colorizationColorBalance = Convert.ToInt32(dwmKey.GetValue("ColorizationColorBalance"))
                 ' Bits 16 to 23 are read as red, 8 to 15 as green and 0 to 7 as blue. For example,
                 ' 0x80FF8000 gives red 0xFF, green 0x80 and blue 0x00. Element 0 of GetBytes is
                 ' the lowest byte on little-endian machines.

@@ -158,7 +158,7 @@ Namespace Core
           Return Nothing
         Catch ex As Exception
           ErrorDuringXInputInitialisation = True
-          Common.Forms.Main.tmrRefresh.Enabled = False
+          EnableMonitoring = False
           Return Nothing
         End Try
       Else

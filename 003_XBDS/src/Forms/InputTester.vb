@@ -80,7 +80,7 @@ Friend Class InputTester
 #Region " Free Edition Options "
         Me.labFreeEditionNotice.Visible = (Common.Features.Edition = XBDS.Common.Features.Editions.Free)
         ' The link shares the notice's visibility, so both appear together.
-        Me.lnkComparisonChart.Visible = Me.labFreeEditionNotice.Visible
+        Me.lnkComparisonChart.Visible = (Common.Features.Edition = XBDS.Common.Features.Editions.Free)
 
         If Common.Features.Edition <> XBDS.Common.Features.Editions.Free Then
             With Me.shapeLeftStick
@@ -311,6 +311,8 @@ Friend Class InputTester
         Me.labGamepad_TriggerLeft.Text = "-"
         Me.labGamepad_TriggerRight.Text = "-"
         Me.labGamepad_Buttons.Text = "-"
+        ' A mask with every bit set never matches a real reading, so the next tick repaints.
+        Me.lastButtonState = UShort.MaxValue
         Me.labGamepad_BatteryType.Text = "- no device -"
         Me.labGamepad_BatteryLevel.Text = "- no device -"
     End Sub

@@ -441,17 +441,15 @@ Friend Class Settings
         Me.graBottom.BackColor = If(active, MetroBackend.ActiveTheme.Colors.Accent, MetroBackend.ActiveTheme.Colors.ControlLightLight)
         Me.lnkNotice.LinkColor = If(active, MetroBackend.ActiveTheme.Colors.AccentLightest, MetroBackend.ActiveTheme.Colors.AccentGreyText)
 
-        ' Menu links are recoloured only when the form goes inactive. Their active colours come
-        ' from the ActivePanel setter.
-        If Not active Then
-            For Each linkLabel As LinkLabel In Me.graMenu.Controls.OfType(Of LinkLabel)
-                With linkLabel
-                    .ActiveLinkColor = If(linkLabel Is Me.activeLinkLabel, MetroBackend.ActiveTheme.Colors.Accent, Color.White)
-                    .LinkColor = If(linkLabel Is Me.activeLinkLabel, MetroBackend.ActiveTheme.Colors.ControlLightLight, Color.White)
-                    .BackColor = If(linkLabel Is Me.activeLinkLabel, Color.White, Color.Transparent)
-                End With
-            Next
-        End If
+        ' Menu links are recoloured whenever the form goes inactive or active again. The active
+        ' link is also coloured by the ActivePanel setter.
+        For Each linkLabel As LinkLabel In Me.graMenu.Controls.OfType(Of LinkLabel)
+            With linkLabel
+                .ActiveLinkColor = If(linkLabel Is Me.activeLinkLabel, MetroBackend.ActiveTheme.Colors.Accent, Color.White)
+                .LinkColor = If(linkLabel Is Me.activeLinkLabel, If(active, MetroBackend.ActiveTheme.Colors.Accent, MetroBackend.ActiveTheme.Colors.ControlLightLight), Color.White)
+                .BackColor = If(linkLabel Is Me.activeLinkLabel, Color.White, Color.Transparent)
+            End With
+        Next
 
     End Sub
 

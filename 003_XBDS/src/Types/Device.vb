@@ -270,8 +270,8 @@ Namespace Types
                 End If
             Else
                 ' update gamepad battery type listviewitem
-                If Not _gamepadBatteryType.ToString = _listViewItem.SubItems(1).Text Then
-                    _listViewItem.SubItems(1).Text = _gamepadBatteryType.ToString
+                If Not GetBatteryType(DeviceTypes.Gamepad) = _listViewItem.SubItems(1).Text Then
+                    _listViewItem.SubItems(1).Text = GetBatteryType(DeviceTypes.Gamepad)
                 End If
                 ' update gamepad battery level listviewitem
                 If Not _gamepadBatteryLevel.ToString = _listViewItem.SubItems(2).Text Then
@@ -280,8 +280,8 @@ Namespace Types
                 ' Without a headset, columns 3 and 4 keep whatever text they already had.
                 If HasHeadset Then
                     ' update headset battery type listviewitem
-                    If Not _headsetBatteryType.ToString = _listViewItem.SubItems(3).Text Then
-                        _listViewItem.SubItems(3).Text = _headsetBatteryType.ToString
+                    If Not GetBatteryType(DeviceTypes.Headset) = _listViewItem.SubItems(3).Text Then
+                        _listViewItem.SubItems(3).Text = GetBatteryType(DeviceTypes.Headset)
                     End If
                     ' update headset battery level listviewitem
                     If Not _headsetBatteryLevel.ToString = _listViewItem.SubItems(4).Text Then

@@ -64,6 +64,11 @@ Public Class AppTests
             Dim settings = app.Initialize(Of Types.Settings)()
             settings.Startup.StartMinimised = True
             Assert.True(app.Settings.Save())
+
+            ' The window settings are written at every exit, also before any window has metrics.
+            File.Delete(app.Locations.File.System)
+            app.Settings.System.Save(Of SystemSettings)(app.Locations.File.System)
+            Assert.True(File.Exists(app.Locations.File.System))
         End Using
 
         Using app = NewApp()
@@ -105,6 +110,24 @@ Public Class AppTests
             app.Settings.Application.EnablePlugins = ApplicationSettings.PluginModes.ScanInstantiate
             app.Initialize(Of Types.Settings)(New Plugin.Host(app))
             Assert.Equal(1, Assert.Single(app.Plugins.List).Settings.Starts)
+        End Using
+
+        ' Settings that cannot be read are neither replaced by the defaults nor saved over.
+        Dim settingsFile As String = Path.Combine(data, "Plugins", "Settings", "0F6C1B2A-5E1D-4C53-9A57-0D1E2F3A4B5C.xml")
+        File.WriteAllText(settingsFile, "{""Starts"":")
+        Using app = NewApp()
+            app.Settings.Application.EnablePlugins = ApplicationSettings.PluginModes.ScanInstantiate
+            app.Initialize(Of Types.Settings)(New Plugin.Host(app))
+            app.Plugins.SavePluginsSettings()
+        End Using
+        Assert.Equal("{""Starts"":", File.ReadAllText(settingsFile))
+
+        ' Scanned only, the plugin has no instance to tell of the shutdown.
+        Using app = NewApp()
+            app.Settings.Application.EnablePlugins = ApplicationSettings.PluginModes.Scan
+            app.Initialize(Of Types.Settings)(New Plugin.Host(app))
+            Assert.Null(Assert.Single(app.Plugins.List).IPlugin)
+            app.Plugins.NotifyOfShutdown()
         End Using
     End Sub
 

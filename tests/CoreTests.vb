@@ -30,6 +30,7 @@ Public Class CoreTests
         Dim app As New App("XBox Device Status", "TESTS_CORE", {"nomutex"})
         app.Logging.Add("Found plugins: -none-", Logging.Levels.Debug, "Plugins")
         app.Logging.Add("Error loading plugin", Logging.Levels.Fatal, "Plugins")
+        app.Logging.Add("Pad 1 lost" & vbLf & "Pad 2 lost", Logging.Levels.Warning, "Devices")
         app.Logging.Add()
 
         ' The log window shows entries from a level up; the session log is written as Save does at exit.
@@ -40,7 +41,7 @@ Public Class CoreTests
         Try
             Assert.True(app.Logging.Save(file))
             Dim loaded = Logging.Load(file)
-            Assert.Equal({(Logging.Levels.Debug, "Plugins", "Found plugins: -none-"), (Logging.Levels.Fatal, "Plugins", "Error loading plugin")},
+            Assert.Equal({(Logging.Levels.Debug, "Plugins", "Found plugins: -none-"), (Logging.Levels.Fatal, "Plugins", "Error loading plugin"), (Logging.Levels.Warning, "Devices", "Pad 1 lost\nPad 2 lost")},
                          loaded.Select(Function(e) (e.Level, e.Category, e.Text)))
         Finally
             System.IO.File.Delete(file)

@@ -21,7 +21,7 @@ Public Class CrashReportTests
         Using tracker As New StandIn("Tracker.exe", $"--port {port} --token test-token --data ""{data}"" --project ""Pad Device Status""")
             Dim app = NewApp(port)
             app.Logging.Add("Pad 2 disconnected.", Logging.Levels.Information, "Devices")
-            Core.AppException = Thrown("The pad state could not be read.")
+            Core.AppException = Thrown("The pad state could not be read.", New IOException("The pad file is locked."))
 
             Dim list As New VellaZa.Suite.Controls.ListView()
             MantisBT.BuildReport(list)
@@ -36,6 +36,7 @@ Public Class CrashReportTests
             Assert.Equal("`Exception`: The pad state could not be read.", CStr(issue("summary")))
             Dim description = CStr(issue("description"))
             Assert.Contains("* The pad state could not be read.", description)
+            Assert.Contains("* The pad file is locked.", description)
             Assert.Contains("> It happened after unplugging pad 2.", description)
             Assert.Contains("Pad 2 disconnected.", description)
         End Using
@@ -62,9 +63,9 @@ Public Class CrashReportTests
         Return app
     End Function
 
-    Private Shared Function Thrown(message As String) As Exception
+    Private Shared Function Thrown(message As String, Optional inner As Exception = Nothing) As Exception
         Try
-            Throw New InvalidOperationException(message)
+            Throw New InvalidOperationException(message, inner)
         Catch ex As Exception
             Return ex
         End Try

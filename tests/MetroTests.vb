@@ -33,6 +33,36 @@ Public Class MetroTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' The ramp behind the Editions flash and the check boxes' hover.
+    ''' </summary>
+    <Fact>
+    Public Sub ColorRamp_BouncesToItsPlayLimitAndKeepsItsBrushesAcrossARebuild()
+        Using ramp As New Internal.ColorRamp(Color.Black, Color.White, 4) With {.AnimationMode = Internal.ColorRamp.AnimationModes.BoundaryBounce, .PlayLimit = 2, .AnimationInterval = 1, .CreateRampBrushes = True}
+            Dim indexes As New List(Of Integer), completed As New List(Of Boolean), kept As Brush = Nothing
+            AddHandler ramp.ColorChanging, Sub(sender, e)
+                                               indexes.Add(e.RampIndex)
+                                               completed.Add(e.IsCompleted)
+                                               kept = e.Brush
+                                           End Sub
+            ramp.StartAnimation()
+            Dim watch = Stopwatch.StartNew()
+            Do While ramp.IsAnimating AndAlso watch.Elapsed.TotalSeconds < 5
+                Application.DoEvents()
+                Threading.Thread.Sleep(5)
+            Loop
+            Assert.Equal({1, 2, 3, 2, 1, 0, 1, 2, 3}, indexes)
+            Assert.Equal(Enumerable.Repeat(False, 8).Concat({True}), completed)
+
+            ' A check box keeps the brush it was handed; a rebuild with new colours must not release it.
+            ramp.EndColor = Color.Green
+            ramp.CreateRamp()
+            Using image As New Bitmap(1, 1), g As Graphics = Graphics.FromImage(image)
+                g.FillRectangle(kept, 0, 0, 1, 1)
+            End Using
+        End Using
+    End Sub
+
     <Fact>
     Public Sub MetroForm_CaptionCloseButtonClosesTheForm()
         Dim form As New TestForm()

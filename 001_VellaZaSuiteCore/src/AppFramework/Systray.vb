@@ -415,8 +415,6 @@ Namespace AppFramework
 
         End Sub
 
-        Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
-
         ''' <summary>
         ''' Converts the stored bitmap to the tray icon and releases the previous icon
         ''' </summary>
@@ -429,7 +427,7 @@ Namespace AppFramework
                 Using tmp As Icon = Icon.FromHandle(hIcon)
                     _notifyIcon.Icon = CType(tmp.Clone(), Icon)
                 End Using
-                DestroyIcon(hIcon)
+                Utility.Win32.User32.DestroyIcon(hIcon)
             End If
             If oldIcon IsNot Nothing Then oldIcon.Dispose()
         End Sub

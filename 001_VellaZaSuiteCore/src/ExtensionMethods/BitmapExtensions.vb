@@ -24,11 +24,9 @@ Public Module BitmapExtensions
 				Return CType(temp.Clone, Icon)
 			End Using
 		Finally
-			DestroyIcon(hIcon)
+			Utility.Win32.User32.DestroyIcon(hIcon)
 		End Try
 	End Function
-
-	Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
 
 	''' <summary>
 	''' Returns an <see cref="Icon"/> created from this <seealso cref="Bitmap"/>.

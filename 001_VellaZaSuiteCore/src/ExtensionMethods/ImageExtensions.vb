@@ -20,11 +20,9 @@ Namespace ExtensionMethods
                     Return DirectCast(temp.Clone(), System.Drawing.Icon)
                 End Using
             Finally
-                DestroyIcon(hIcon)
+                Utility.Win32.User32.DestroyIcon(hIcon)
             End Try
         End Function
-
-        Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As System.IntPtr) As Boolean
 
         <System.Runtime.CompilerServices.Extension()>
         Public Function Opacity(ByRef image As System.Drawing.Image, ByVal alpha As Single) As System.Drawing.Image

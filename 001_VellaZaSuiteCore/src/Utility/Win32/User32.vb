@@ -3,12 +3,16 @@ Imports System.Runtime.InteropServices
 Namespace Utility.Win32
 
 	''' <summary>
-	''' user32 functions and structures used by Session and FormExtensions.
+	''' user32 functions and structures used by Session, FormExtensions and the icon conversions.
 	''' </summary>
 	Public Class User32
 
 		<DllImport("user32.dll", SetLastError:=True)>
 		Public Shared Function LockWorkStation() As <MarshalAs(UnmanagedType.Bool)> Boolean
+		End Function
+
+		<DllImport("user32.dll")>
+		Public Shared Function DestroyIcon(ByVal hIcon As IntPtr) As <MarshalAs(UnmanagedType.Bool)> Boolean
 		End Function
 
 		Public Enum AccentStates

@@ -336,24 +336,24 @@ Namespace AppFramework
 				If Not uf.Enabled OrElse uf.Name.IsEmpty OrElse uf.Destination.IsEmpty Then Continue For
 				Dim dests As String() = uf.Destination.Split("|"c)
 				For i As Integer = 0 To dests.Length - 1
-				destination = InjectDestCodes(dests(i))
-				If Not uf.Extract Then
-					If Not uf.RequiresPrevious OrElse FileSystem.IO.File.Exists(destination).Item1 Then
-						If Not CopyOrMove(IO.Path.Combine(_parent.Locations.Path.UpdatesTemp, uf.Name), destination, i < dests.Length - 1) Then
-							_parent.AddLogEntryIfEnabled(String.Format("Error moving '{0}' to {1}.", uf.Name, destination), Logging.Levels.Fatal, "Plugin")
+					destination = InjectDestCodes(dests(i))
+					If Not uf.Extract Then
+						If Not uf.RequiresPrevious OrElse FileSystem.IO.File.Exists(destination).Item1 Then
+							If Not CopyOrMove(IO.Path.Combine(_parent.Locations.Path.UpdatesTemp, uf.Name), destination, i < dests.Length - 1) Then
+								_parent.AddLogEntryIfEnabled(String.Format("Error moving '{0}' to {1}.", uf.Name, destination), Logging.Levels.Fatal, "Plugin")
+								success = False
+							End If
+						End If
+					Else
+						Dim archive As New FileSystem.IO.File.Archive(Parent.Locations.File.Archiver) With {
+							.Filename = IO.Path.Combine(_parent.Locations.Path.UpdatesTemp, uf.Name),
+							.DecompressionDestination = IO.Path.GetDirectoryName(destination)
+						}
+						If Not archive.Decompress() Then
+							_parent.AddLogEntryIfEnabled(String.Format("Error decompressing '{0}': {1}", uf.Name, archive.OutputStandard), Logging.Levels.Fatal, "Plugin")
 							success = False
 						End If
 					End If
-				Else
-					Dim archive As New FileSystem.IO.File.Archive(Parent.Locations.File.Archiver) With {
-						.Filename = IO.Path.Combine(_parent.Locations.Path.UpdatesTemp, uf.Name),
-						.DecompressionDestination = IO.Path.GetDirectoryName(destination)
-					}
-					If Not archive.Decompress() Then
-						_parent.AddLogEntryIfEnabled(String.Format("Error decompressing '{0}': {1}", uf.Name, archive.OutputStandard), Logging.Levels.Fatal, "Plugin")
-						success = False
-					End If
-				End If
 				Next
 			Next
 			If success Then FileSystem.IO.File.Delete(dbFile)

@@ -120,30 +120,30 @@ Namespace AppFramework
 
             Try
                 Using reader As TextReader = File.OpenText(fileName)
-                ' Each line is expected as time, category, level and text separated by tabs, the
-                ' layout Save writes.
-                While reader.Peek <> -1
-                    Dim line As String = reader.ReadLine
+                    ' Each line is expected as time, category, level and text separated by tabs, the
+                    ' layout Save writes.
+                    While reader.Peek <> -1
+                        Dim line As String = reader.ReadLine
 
-                    If line.IsNotEmpty AndAlso line.Contains(vbTab) Then
-                        Dim itm = line.Split(vbTab)
-                        If itm IsNot Nothing AndAlso itm.Length <> 0 Then
-                            Dim dt As DateTime, le As Levels
-                            ' Lines whose time or level fail to parse are skipped silently.
-                            ' Enum.TryParse also accepts a numeric level. A line with fewer than
-                            ' three fields throws here, and the catch then returns Nothing for the
-                            ' whole file.
-                            If DateTime.TryParse(itm(0), dt) AndAlso [Enum].TryParse(itm(2), le) Then
-                                ' Time is overwritten after construction, replacing DateTime.Now.
-                                ' A line with exactly three fields throws here. A Category saved
-                                ' as Nothing comes back as "", and the \t and \n escapes written
-                                ' by Save stay as literal text.
-                                entriesCollection.Add(New Entry(text:=itm(3), level:=le, category:=itm(1)) With {.Time = dt})
+                        If line.IsNotEmpty AndAlso line.Contains(vbTab) Then
+                            Dim itm = line.Split(vbTab)
+                            If itm IsNot Nothing AndAlso itm.Length <> 0 Then
+                                Dim dt As DateTime, le As Levels
+                                ' Lines whose time or level fail to parse are skipped silently.
+                                ' Enum.TryParse also accepts a numeric level. A line with fewer than
+                                ' three fields throws here, and the catch then returns Nothing for the
+                                ' whole file.
+                                If DateTime.TryParse(itm(0), dt) AndAlso [Enum].TryParse(itm(2), le) Then
+                                    ' Time is overwritten after construction, replacing DateTime.Now.
+                                    ' A line with exactly three fields throws here. A Category saved
+                                    ' as Nothing comes back as "", and the \t and \n escapes written
+                                    ' by Save stay as literal text.
+                                    entriesCollection.Add(New Entry(text:=itm(3), level:=le, category:=itm(1)) With {.Time = dt})
+                                End If
                             End If
                         End If
-                    End If
-                End While
-                reader.Close()
+                    End While
+                    reader.Close()
                 End Using
             Catch ex As Exception
                 ' Any error discards every entry read so far.

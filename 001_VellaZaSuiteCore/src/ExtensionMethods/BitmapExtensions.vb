@@ -50,15 +50,15 @@ Public Module BitmapExtensions
 		' original neighbours.
 		Dim source As New Bitmap(bitmap)
 		Try
-		For x As Integer = 0 To bitmap.Width - 1
-			For y As Integer = 0 To bitmap.Height - 1
-				If Not alphaEdgesOnly Then
-					bitmap.SetPixel(x, y, Average(source, blurSize, bitmap.PhysicalDimension, x, y))
-				ElseIf source.GetPixel(x, y).A <> 255 Then
-					bitmap.SetPixel(x, y, Average(source, blurSize, bitmap.PhysicalDimension, x, y))
-				End If
+			For x As Integer = 0 To bitmap.Width - 1
+				For y As Integer = 0 To bitmap.Height - 1
+					If Not alphaEdgesOnly Then
+						bitmap.SetPixel(x, y, Average(source, blurSize, bitmap.PhysicalDimension, x, y))
+					ElseIf source.GetPixel(x, y).A <> 255 Then
+						bitmap.SetPixel(x, y, Average(source, blurSize, bitmap.PhysicalDimension, x, y))
+					End If
+				Next
 			Next
-		Next
 		Finally
 			source.Dispose()
 		End Try

@@ -226,9 +226,8 @@ Namespace Types
             ' The key is "<style>_battery:<level>". For example, Glossy at Low gives
             ' "glossy_battery:low". Image list keys must match this form.
             Dim iconKey As String = $"{Startup.AppSettings.Gui.IconStyle.ToString.ToLower}_battery:disconnected"
-            ' 0 is BatteryTypes.Unknown, so an unknown type gets the same disconnected icon and
-            ' colour as Disconnected.
-            If _gamepadBatteryType = 0 OrElse _gamepadBatteryType = BatteryTypes.Disconnected Then
+            ' An unknown type gets the same disconnected icon and colour as Disconnected.
+            If _gamepadBatteryType = BatteryTypes.Unknown OrElse _gamepadBatteryType = BatteryTypes.Disconnected Then
                 iconColour = Startup.AppSettings.Advanced.Colour_Disconnected
             Else
                 iconKey = $"{Startup.AppSettings.Gui.IconStyle.ToString.ToLower}_battery:{_gamepadBatteryLevel.ToString.ToLower}"
@@ -256,36 +255,36 @@ Namespace Types
             ' An invalid gamepad shows the placeholder in all four columns, including the headset
             ' ones.
             If Not IsGamepadValid Then
-                If Not _listViewItem.SubItems(1).Text = Startup.AppSettings.Advanced.EmptyListViewPlaceholder Then
-                    _listViewItem.SubItems(1).Text = Startup.AppSettings.Advanced.EmptyListViewPlaceholder
+                If Not _listViewItem.SubItems(Common.Gui.COLUMN_GAMEPAD_BATTERY_TYPE).Text = Startup.AppSettings.Advanced.EmptyListViewPlaceholder Then
+                    _listViewItem.SubItems(Common.Gui.COLUMN_GAMEPAD_BATTERY_TYPE).Text = Startup.AppSettings.Advanced.EmptyListViewPlaceholder
                 End If
-                If Not _listViewItem.SubItems(2).Text = Startup.AppSettings.Advanced.EmptyListViewPlaceholder Then
-                    _listViewItem.SubItems(2).Text = Startup.AppSettings.Advanced.EmptyListViewPlaceholder
+                If Not _listViewItem.SubItems(Common.Gui.COLUMN_GAMEPAD_BATTERY_LEVEL).Text = Startup.AppSettings.Advanced.EmptyListViewPlaceholder Then
+                    _listViewItem.SubItems(Common.Gui.COLUMN_GAMEPAD_BATTERY_LEVEL).Text = Startup.AppSettings.Advanced.EmptyListViewPlaceholder
                 End If
-                If Not _listViewItem.SubItems(3).Text = Startup.AppSettings.Advanced.EmptyListViewPlaceholder Then
-                    _listViewItem.SubItems(3).Text = Startup.AppSettings.Advanced.EmptyListViewPlaceholder
+                If Not _listViewItem.SubItems(Common.Gui.COLUMN_HEADSET_BATTERY_TYPE).Text = Startup.AppSettings.Advanced.EmptyListViewPlaceholder Then
+                    _listViewItem.SubItems(Common.Gui.COLUMN_HEADSET_BATTERY_TYPE).Text = Startup.AppSettings.Advanced.EmptyListViewPlaceholder
                 End If
-                If Not _listViewItem.SubItems(4).Text = Startup.AppSettings.Advanced.EmptyListViewPlaceholder Then
-                    _listViewItem.SubItems(4).Text = Startup.AppSettings.Advanced.EmptyListViewPlaceholder
+                If Not _listViewItem.SubItems(Common.Gui.COLUMN_HEADSET_BATTERY_LEVEL).Text = Startup.AppSettings.Advanced.EmptyListViewPlaceholder Then
+                    _listViewItem.SubItems(Common.Gui.COLUMN_HEADSET_BATTERY_LEVEL).Text = Startup.AppSettings.Advanced.EmptyListViewPlaceholder
                 End If
             Else
                 ' update gamepad battery type listviewitem
-                If Not GetBatteryType(DeviceTypes.Gamepad) = _listViewItem.SubItems(1).Text Then
-                    _listViewItem.SubItems(1).Text = GetBatteryType(DeviceTypes.Gamepad)
+                If Not GetBatteryType(DeviceTypes.Gamepad) = _listViewItem.SubItems(Common.Gui.COLUMN_GAMEPAD_BATTERY_TYPE).Text Then
+                    _listViewItem.SubItems(Common.Gui.COLUMN_GAMEPAD_BATTERY_TYPE).Text = GetBatteryType(DeviceTypes.Gamepad)
                 End If
                 ' update gamepad battery level listviewitem
-                If Not _gamepadBatteryLevel.ToString = _listViewItem.SubItems(2).Text Then
-                    _listViewItem.SubItems(2).Text = GetBatteryLevel(DeviceTypes.Gamepad)
+                If Not _gamepadBatteryLevel.ToString = _listViewItem.SubItems(Common.Gui.COLUMN_GAMEPAD_BATTERY_LEVEL).Text Then
+                    _listViewItem.SubItems(Common.Gui.COLUMN_GAMEPAD_BATTERY_LEVEL).Text = GetBatteryLevel(DeviceTypes.Gamepad)
                 End If
                 ' Without a headset, columns 3 and 4 keep whatever text they already had.
                 If HasHeadset Then
                     ' update headset battery type listviewitem
-                    If Not GetBatteryType(DeviceTypes.Headset) = _listViewItem.SubItems(3).Text Then
-                        _listViewItem.SubItems(3).Text = GetBatteryType(DeviceTypes.Headset)
+                    If Not GetBatteryType(DeviceTypes.Headset) = _listViewItem.SubItems(Common.Gui.COLUMN_HEADSET_BATTERY_TYPE).Text Then
+                        _listViewItem.SubItems(Common.Gui.COLUMN_HEADSET_BATTERY_TYPE).Text = GetBatteryType(DeviceTypes.Headset)
                     End If
                     ' update headset battery level listviewitem
-                    If Not _headsetBatteryLevel.ToString = _listViewItem.SubItems(4).Text Then
-                        _listViewItem.SubItems(4).Text = GetBatteryLevel(DeviceTypes.Headset)
+                    If Not _headsetBatteryLevel.ToString = _listViewItem.SubItems(Common.Gui.COLUMN_HEADSET_BATTERY_LEVEL).Text Then
+                        _listViewItem.SubItems(Common.Gui.COLUMN_HEADSET_BATTERY_LEVEL).Text = GetBatteryLevel(DeviceTypes.Headset)
                     End If
                 End If
             End If
@@ -298,25 +297,25 @@ Namespace Types
         ''' </summary>
         Friend Sub PopulateFromBatteryInformation(information As Core.XInput.XInputBatteryInformation)
             Select Case information.BatteryType
-                Case 0
+                Case Core.XInput.BatteryTypes.BATTERY_TYPE_DISCONNECTED
                     GamepadBatteryType = BatteryTypes.Disconnected
-                Case 1
+                Case Core.XInput.BatteryTypes.BATTERY_TYPE_WIRED
                     GamepadBatteryType = BatteryTypes.Wired
-                Case 3
+                Case Core.XInput.BatteryTypes.BATTERY_TYPE_NIMH
                     GamepadBatteryType = BatteryTypes.NiMH
-                Case 2
+                Case Core.XInput.BatteryTypes.BATTERY_TYPE_ALKALINE
                     GamepadBatteryType = BatteryTypes.Alkaline
-                Case 255
+                Case Core.XInput.BatteryTypes.BATTERY_TYPE_UNKNOWN
                     GamepadBatteryType = BatteryTypes.Unknown
             End Select
             Select Case information.BatteryLevel
-                Case 0
+                Case Core.XInput.BatteryLevels.BATTERY_LEVEL_EMPTY
                     GamepadBatteryLevel = BatteryLevels.Empty
-                Case 1
+                Case Core.XInput.BatteryLevels.BATTERY_LEVEL_LOW
                     GamepadBatteryLevel = BatteryLevels.Low
-                Case 2
+                Case Core.XInput.BatteryLevels.BATTERY_LEVEL_MEDIUM
                     GamepadBatteryLevel = BatteryLevels.Medium
-                Case 3
+                Case Core.XInput.BatteryLevels.BATTERY_LEVEL_FULL
                     GamepadBatteryLevel = BatteryLevels.Full
             End Select
         End Sub
@@ -327,7 +326,7 @@ Namespace Types
         ''' </summary>
         Friend Function GetBatteryType(device As DeviceTypes) As String
             If device = DeviceTypes.Gamepad Then
-                If _gamepadBatteryType = 0 OrElse _gamepadBatteryType = BatteryTypes.Disconnected Then
+                If _gamepadBatteryType = BatteryTypes.Unknown OrElse _gamepadBatteryType = BatteryTypes.Disconnected Then
                     Return Startup.AppSettings.Advanced.EmptyListViewPlaceholder
                 ElseIf _gamepadBatteryType = BatteryTypes.NiMH Then
                     Return "Nickel–Metal Hydride"
@@ -335,7 +334,7 @@ Namespace Types
                     Return _gamepadBatteryType.ToString()
                 End If
             ElseIf device = DeviceTypes.Headset Then
-                If _headsetBatteryType = 0 OrElse _headsetBatteryType = BatteryTypes.Disconnected Then
+                If _headsetBatteryType = BatteryTypes.Unknown OrElse _headsetBatteryType = BatteryTypes.Disconnected Then
                     Return Startup.AppSettings.Advanced.EmptyListViewPlaceholder
                 ElseIf _headsetBatteryType = BatteryTypes.NiMH Then
                     Return "Nickel–Metal Hydride"
@@ -396,8 +395,8 @@ Namespace Types
             Me.IsMocked = True
             Me.HasHeadset = attachHeadset
             ' 1. Choose a random power source - if we eventually implement this into the renderer we can do it properly :)
-            Dim efPower As Integer = Helpers.Random.Next(0, 3)
-            Select Case efPower
+            Dim gpPower As Integer = Helpers.Random.Next(0, 3)
+            Select Case gpPower
                 Case 0
                     Me.GamepadBatteryType = BatteryTypes.Wired
                 Case 1

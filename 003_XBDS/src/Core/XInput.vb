@@ -6,18 +6,18 @@ Public Class XInput
     ''' systems use 1.3. The second argument picks gamepad or headset, as in BatteryDeviceType. True
     ''' means the native call returned 0, the success code.
     ''' </summary>
-    Public Shared Function GetBatteryInformation(ByVal uJoyID As Integer, ByVal uJoyID2 As UInteger, ByRef pBatteryInformation As XInputBatteryInformation) As Boolean
+    Public Shared Function GetBatteryInformation(ByVal uJoyID As Integer, ByVal devType As UInteger, ByRef pBatteryInformation As XInputBatteryInformation) As Boolean
         If AppSettings.Advanced.XInputVersion = Types.SettingsClasses.Advanced.XInputVersionsUser.XInput14 Then
-            Return XInput14.XInputGetBatteryInformation(uJoyID, uJoyID2, pBatteryInformation) = 0
+            Return XInput14.XInputGetBatteryInformation(uJoyID, devType, pBatteryInformation) = 0
         ElseIf AppSettings.Advanced.XInputVersion = Types.SettingsClasses.Advanced.XInputVersionsUser.XInput13 Then
-            Return XInput13.XInputGetBatteryInformation(uJoyID, uJoyID2, pBatteryInformation) = 0
+            Return XInput13.XInputGetBatteryInformation(uJoyID, devType, pBatteryInformation) = 0
         Else
             If VellaZa.Suite.Metro.Utility.OperatingSystem.IsWindows8orAbove Then
                 'use new version of XInput
-                Return XInput14.XInputGetBatteryInformation(uJoyID, uJoyID2, pBatteryInformation) = 0
+                Return XInput14.XInputGetBatteryInformation(uJoyID, devType, pBatteryInformation) = 0
             Else
                 'use old version of XInput
-                Return XInput13.XInputGetBatteryInformation(uJoyID, uJoyID2, pBatteryInformation) = 0
+                Return XInput13.XInputGetBatteryInformation(uJoyID, devType, pBatteryInformation) = 0
             End If
         End If
     End Function
@@ -46,23 +46,15 @@ Public Class XInput
     ''' </summary>
     Public Shared Function GetCapabilities(ByVal deviceIndex As Integer, ByRef caps As XInputCapabilities) As Boolean
         If AppSettings.Advanced.XInputVersion = Types.SettingsClasses.Advanced.XInputVersionsUser.XInput14 Then
-            Dim res As Integer
             ' XINPUT_FLAG_GAMEPAD limits the query to gamepad-type controllers.
-            res = XInput14.XInputGetCapabilities(deviceIndex, XInputConstants.XINPUT_FLAG_GAMEPAD, caps)
-            Return res = 0
+            Return XInput14.XInputGetCapabilities(deviceIndex, XInputConstants.XINPUT_FLAG_GAMEPAD, caps) = 0
         ElseIf AppSettings.Advanced.XInputVersion = Types.SettingsClasses.Advanced.XInputVersionsUser.XInput13 Then
-            Dim res As Integer
-            res = XInput13.XInputGetCapabilities(deviceIndex, XInputConstants.XINPUT_FLAG_GAMEPAD, caps)
-            Return res = 0
+            Return XInput13.XInputGetCapabilities(deviceIndex, XInputConstants.XINPUT_FLAG_GAMEPAD, caps) = 0
         Else
             If VellaZa.Suite.Metro.Utility.OperatingSystem.IsWindows8orAbove Then
-                Dim res As Integer
-                res = XInput14.XInputGetCapabilities(deviceIndex, XInputConstants.XINPUT_FLAG_GAMEPAD, caps)
-                Return res = 0
+                Return XInput14.XInputGetCapabilities(deviceIndex, XInputConstants.XINPUT_FLAG_GAMEPAD, caps) = 0
             Else
-                Dim res As Integer
-                res = XInput13.XInputGetCapabilities(deviceIndex, XInputConstants.XINPUT_FLAG_GAMEPAD, caps)
-                Return res = 0
+                Return XInput13.XInputGetCapabilities(deviceIndex, XInputConstants.XINPUT_FLAG_GAMEPAD, caps) = 0
             End If
         End If
     End Function
@@ -86,7 +78,7 @@ Public Class XInput
     ''' this version is selected and called, as a DllNotFoundException.
     ''' </summary>
     Public Class XInput13
-        Friend Declare Function XInputGetBatteryInformation Lib "xinput1_3.dll" (ByVal uJoyID As Integer, ByVal uJoyID2 As UInteger, ByRef pBatteryInformation As XInputBatteryInformation) As Short
+        Friend Declare Function XInputGetBatteryInformation Lib "xinput1_3.dll" (ByVal uJoyID As Integer, ByVal devType As UInteger, ByRef pBatteryInformation As XInputBatteryInformation) As Short
 
         Friend Declare Function XInputGetState Lib "xinput1_3.dll" (ByVal dwUserIndex As Integer, ByRef pState As XInputState) As Boolean
 
@@ -103,7 +95,7 @@ Public Class XInput
     ''' signatures so the dispatchers can swap them.
     ''' </summary>
     Public Class XInput14
-        Friend Declare Function XInputGetBatteryInformation Lib "xinput1_4.dll" (ByVal uJoyID As Integer, ByVal uJoyID2 As UInteger, ByRef pBatteryInformation As XInputBatteryInformation) As Short
+        Friend Declare Function XInputGetBatteryInformation Lib "xinput1_4.dll" (ByVal uJoyID As Integer, ByVal devType As UInteger, ByRef pBatteryInformation As XInputBatteryInformation) As Short
 
         Friend Declare Function XInputGetState Lib "xinput1_4.dll" (ByVal dwUserIndex As Integer, ByRef pState As XInputState) As Boolean
 

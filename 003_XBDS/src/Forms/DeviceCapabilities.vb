@@ -114,8 +114,8 @@ Friend Class DeviceCapabilities
                     End If
                     AddKeyValueItem(device.Value, "Device ID", device.Value.DeviceIndex.ToString)
                     AddKeyValueItem(device.Value, "Player ID", device.Value.PlayerIndex.ToString)
-                    ' Only type 1 gets a name. Any other type is shown as its raw number.
-                    AddKeyValueItem(device.Value, "Type", If(capabilities.Type = 1, "Gamepad", capabilities.Type.ToString))
+                    ' Only the gamepad type gets a name. Any other type is shown as its raw number.
+                    AddKeyValueItem(device.Value, "Type", If(capabilities.Type = XBDS.Core.XInput.XInputConstants.XINPUT_DEVTYPE_GAMEPAD, "Gamepad", capabilities.Type.ToString))
                     AddKeyValueItem(device.Value, "SubType", capabilities.SubType.ToString)
                     AddKeyValueItem(device.Value, "Features", If(capabilities.Flags = 0, "- unknown -", capabilities.Flags.ToString))
 

@@ -247,7 +247,7 @@ Friend Class InputTester
 
         ' If the battery query fails, both labels fall back to the same text as when no device is
         ' present.
-        If XBDS.Core.XInput.GetBatteryInformation(Me._activeDevice.DeviceIndex, 0UI, batteryStats) = True Then
+        If XBDS.Core.XInput.GetBatteryInformation(Me._activeDevice.DeviceIndex, XBDS.Core.XInput.BatteryDeviceType.BATTERY_DEVTYPE_GAMEPAD, batteryStats) = True Then
             Me.labGamepad_BatteryType.Text = CType(batteryStats.BatteryType, XBDS.Core.XInput.BatteryTypes).ToString
             Me.labGamepad_BatteryLevel.Text = CType(batteryStats.BatteryLevel, XBDS.Core.XInput.BatteryLevels).ToString
         Else

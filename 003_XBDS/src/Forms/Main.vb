@@ -264,7 +264,7 @@ Public Class Main
 
         ' With Shift held, the menu opens at the cursor instead of under the button.
         If My.Computer.Keyboard.ShiftKeyDown = False Then
-            ctxMenu.Show(menuWindowButton.GetButtonPoint(CType(3, VellaZa.Suite.Metro.Forms.Controls.WindowButtons.ButtonLocations), 0, 1, 0, 0))
+            ctxMenu.Show(menuWindowButton.GetButtonPoint(VellaZa.Suite.Metro.Forms.Controls.WindowButtons.ButtonLocations.BottomLeft, 0, 1, 0, 0))
         Else
             ctxMenu.Show(Cursor.Position)
         End If

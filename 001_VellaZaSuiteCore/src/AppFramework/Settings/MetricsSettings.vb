@@ -398,7 +398,7 @@ Namespace AppFramework.Settings
         ''' field's initial value.
         ''' </summary>
         Public Function ShouldSerializeState() As Boolean
-            Return CInt(_State) <> 0
+            Return _State <> FormWindowState.Normal
         End Function
 
         Private _TopMost As Boolean?

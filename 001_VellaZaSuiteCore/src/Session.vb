@@ -81,7 +81,7 @@ Public Class Session
 	<Flags()>
 	Public Enum LockOptions
 
-		None = CInt(&H0)
+		None = &H0
 
 	End Enum
 
@@ -89,7 +89,7 @@ Public Class Session
 	<Flags()>
 	Public Enum LogOffOptions
 
-		None = CInt(&H0)
+		None = &H0
 
 	End Enum
 
@@ -97,19 +97,19 @@ Public Class Session
 	<Flags()>
 	Public Enum HibernateOptions
 
-		None = CInt(&H0)
+		None = &H0
 
 		''' <summary>
 		''' [true] to force the system to hibernate immediately after the event handlers are called;
 		''' [false] to verify that the application can be hibernated. Calling this function with force
 		''' set to false does not guarantee that the hibernate will not be postponed or canceled.
 		''' </summary>
-		Force = CInt(&H1)
+		Force = &H1
 
 		''' <summary>
 		''' [true] to disable the wake event; otherwise, [false].
 		''' </summary>
-		DisableWakeEvent = CInt(&H2)
+		DisableWakeEvent = &H2
 
 	End Enum
 
@@ -117,7 +117,7 @@ Public Class Session
 	<Flags()>
 	Public Enum RestartOptions
 
-		None = CInt(&H0)
+		None = &H0
 
 	End Enum
 
@@ -125,7 +125,7 @@ Public Class Session
 	<Flags()>
 	Public Enum ShutdownOptions
 
-		None = CInt(&H0)
+		None = &H0
 
 	End Enum
 
@@ -133,19 +133,19 @@ Public Class Session
 	<Flags()>
 	Public Enum SleepOptions
 
-		None = CInt(&H0)
+		None = &H0
 
 		''' <summary>
 		''' [true] to force the system to suspend immediately after the event handlers are called;
 		''' [false] to verify that the application can be suspended. Calling this function with
 		''' force set to false does not guarantee that the suspend will not be postponed or canceled.
 		''' </summary>
-		Force = CInt(&H1)
+		Force = &H1
 
 		''' <summary>
 		''' [true] to disable the wake event; otherwise, [false].
 		''' </summary>
-		DisableWakeEvent = CInt(&H2)
+		DisableWakeEvent = &H2
 
 	End Enum
 

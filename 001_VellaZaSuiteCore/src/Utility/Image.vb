@@ -559,8 +559,8 @@ Namespace Utility
                 rtb.SelectionLength = 1
                 ' The fill comes from the character's text colour and the outline from its
                 ' background colour.
-                TextBrush.Color = CType(rtb.SelectionColor, Drawing.Color)
-                TextPen.Color = CType(rtb.SelectionBackColor, Drawing.Color)
+                TextBrush.Color = rtb.SelectionColor
+                TextPen.Color = rtb.SelectionBackColor
                 graphics.DrawPath(TextPen, pathOut)
                 ' The fill is drawn one pixel left of the path origin to sit inside the widened
                 ' outline.

@@ -294,7 +294,7 @@ Namespace Forms.Controls
         End Sub
 
         Private Sub MetroLinkLabel_HandleDestroyed(ByVal sender As Object, ByVal e As EventArgs) Handles Me.HandleDestroyed
-            Dim frm As Form = If(_metroForm IsNot Nothing, DirectCast(_metroForm, Form), Me.ParentForm)
+            Dim frm As Form = If(_metroForm, Me.ParentForm)
             If formEventsAlreadyAdded AndAlso frm IsNot Nothing Then
                 ' A new delegate still removes the one added earlier, because delegates to the
                 ' same method on the same instance compare equal.

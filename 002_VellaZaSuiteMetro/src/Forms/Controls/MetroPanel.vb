@@ -117,15 +117,15 @@ Public Partial Class MetroPanel
         Set(value As Themes.AccentedColors)
             ' The old theme and colour are saved before they are overwritten, so the event can
             ' report both.
-            Dim oBK As Themes.AccentedColors = _backTheme
-            Dim oBC = _backThemeColor
+            Dim oldTheme As Themes.AccentedColors = _backTheme
+            Dim oldColor = _backThemeColor
             _backTheme = value
             _backThemeColor = MetroBackend.GetThemedColor(_backTheme, BackColor, ForeColor)
             If _backThemeBrush IsNot Nothing Then _backThemeBrush.Dispose()
             _backThemeBrush = New SolidBrush(_backThemeColor)
             Invalidate()
             ' Raised on every assignment, even when the value is the same.
-            RaiseEvent BackThemeChanged(Me, New MetroBaseControl.ThemeColorChangedEventArgs(oBK, _backTheme, oBC, _backThemeColor))
+            RaiseEvent BackThemeChanged(Me, New MetroBaseControl.ThemeColorChangedEventArgs(oldTheme, _backTheme, oldColor, _backThemeColor))
         End Set
     End Property
 

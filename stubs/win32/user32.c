@@ -32,7 +32,7 @@ int GetLastInputInfo(LASTINPUTINFO *plii)
     return 1;
 }
 
-/* 001's icon conversions and Systray release the HICON that Bitmap.GetHicon made. Under Mono that
+/* 001's BitmapExtensions.ToIcon releases the HICON that Bitmap.GetHicon made. Under Mono that
  * handle is not a Win32 icon, so there is nothing to destroy here. */
 int DestroyIcon(void *hIcon)
 {

@@ -420,15 +420,8 @@ Namespace AppFramework
         ''' </summary>
         Private Sub SetNotifyIconImage()
             Dim oldIcon As Icon = _notifyIcon.Icon
-            If _bitmap Is Nothing Then
-                _notifyIcon.Icon = Nothing
-            Else
-                Dim hIcon As IntPtr = _bitmap.GetHicon()
-                Using tmp As Icon = Icon.FromHandle(hIcon)
-                    _notifyIcon.Icon = CType(tmp.Clone(), Icon)
-                End Using
-                Utility.Win32.User32.DestroyIcon(hIcon)
-            End If
+            ' Nothing gives Nothing, which clears the icon.
+            _notifyIcon.Icon = ExtensionMethods.BitmapExtensions.ToIcon(_bitmap)
             If oldIcon IsNot Nothing Then oldIcon.Dispose()
         End Sub
 

@@ -12,16 +12,8 @@ Namespace ExtensionMethods
             ' Nothing passes through as Nothing here, whereas ToHIcon throws.
             If image Is Nothing Then Return Nothing
             ' Throws InvalidCastException for any Image that is not a Bitmap, such as a Metafile.
-            ' Icon.FromHandle does not take ownership of the HICON from GetHicon, so an owned copy
-            ' is returned and that handle is released here.
-            Dim hIcon As System.IntPtr = DirectCast(image, System.Drawing.Bitmap).GetHicon
-            Try
-                Using temp As System.Drawing.Icon = System.Drawing.Icon.FromHandle(hIcon)
-                    Return DirectCast(temp.Clone(), System.Drawing.Icon)
-                End Using
-            Finally
-                Utility.Win32.User32.DestroyIcon(hIcon)
-            End Try
+            ' The Bitmap conversion returns an owned copy and releases the handle from GetHicon.
+            Return BitmapExtensions.ToIcon(DirectCast(image, System.Drawing.Bitmap))
         End Function
 
         <System.Runtime.CompilerServices.Extension()>

@@ -3,7 +3,7 @@ Imports System.Runtime.InteropServices
 Namespace Utility.Win32
 
 	''' <summary>
-	''' user32 functions and structures used by Session, FormExtensions and the icon conversions.
+	''' user32 functions and structures used by Session, FormExtensions and BitmapExtensions.ToIcon.
 	''' </summary>
 	Public Class User32
 

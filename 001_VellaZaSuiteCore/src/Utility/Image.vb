@@ -779,16 +779,15 @@ Namespace Utility
                 End If
             End Using
 
+            ' A failed save still releases the images below and then reports False.
+            Dim saved As Boolean = True
             Select Case format
                 Case ThumbnailFormat.PNG
                     Try
                         ' Save without a format writes PNG for a bitmap created in memory.
                         thumbnail.Save(destinationFilename)
                     Catch ex As Exception
-                        gfx.Dispose()
-                        image.Dispose()
-                        thumbnail.Dispose()
-                        Return False
+                        saved = False
                     End Try
 
                     Exit Select
@@ -796,10 +795,7 @@ Namespace Utility
                     Try
                         thumbnail.Save(destinationFilename, Drawing.Imaging.ImageFormat.Gif)
                     Catch ex As Exception
-                        gfx.Dispose()
-                        image.Dispose()
-                        thumbnail.Dispose()
-                        Return False
+                        saved = False
                     End Try
 
                     Exit Select
@@ -815,10 +811,7 @@ Namespace Utility
                     Try
                         thumbnail.Save(destinationFilename, jgpEncoders(1), myEncoderParameters)
                     Catch ex As Exception
-                        gfx.Dispose()
-                        image.Dispose()
-                        thumbnail.Dispose()
-                        Return False
+                        saved = False
                     End Try
 
                     Exit Select
@@ -826,7 +819,7 @@ Namespace Utility
             gfx.Dispose()
             image.Dispose()
             thumbnail.Dispose()
-            Return True
+            Return saved
         End Function
 
         ''' <summary>

@@ -102,14 +102,8 @@ Partial Public Class MetroFooter
     End Sub
 
     ''' <summary>
-    ''' Unhooks the form events that HandleCreated attached.
+    ''' Unhooks the form events that HandleCreated attached once the form has closed, so a cancelled close keeps them.
     ''' </summary>
-    Private Sub Form_Closing(sender As Object, e As FormClosingEventArgs)
-        RemoveHandler _metroForm.Activated, AddressOf Form_Activated
-        RemoveHandler _metroForm.Deactivate, AddressOf Form_Deactivated
-        RemoveHandler _metroForm.FormClosing, AddressOf Form_Closing
-    End Sub
-
     Private Sub Form_Closed(sender As Object, e As FormClosedEventArgs)
         RemoveHandler _metroForm.Activated, AddressOf Form_Activated
         RemoveHandler _metroForm.Deactivate, AddressOf Form_Deactivated

@@ -170,12 +170,10 @@ Partial Public MustInherit Class MetroBaseControl
     End Sub
 
     ''' <summary>
-    ''' Runs once a handle exists, so FindForm can see the containing form. Both setup paths run
-    ''' here.
+    ''' Runs once a handle exists, so FindForm can see the containing form.
     ''' </summary>
     Private Sub MetroBaseControl_HandleCreated(sender As Object, e As EventArgs) Handles Me.HandleCreated
         InitialiseForParent()
-        MetroBaseControl_ParentChanged(Me, EventArgs.Empty)
     End Sub
 
     Private Sub MetroBaseControl_ParentChanged(sender As Object, e As EventArgs) Handles Me.ParentChanged
@@ -263,28 +261,18 @@ Partial Public MustInherit Class MetroBaseControl
 #Region "Parent Form Setup"
 
     ''' <summary>
-    ''' This guards both setup paths, so repeated handle creation or parent changes do not add the
+    ''' This guards the form setup, so repeated handle creation or parent changes do not add the
     ''' dragger and handler again.
     ''' </summary>
     Private handlersInstalled As Boolean
 
+    ''' <summary>
+    ''' The form is hooked as on a parent change; a new handle on a MetroForm also recomputes the
+    ''' colours.
+    ''' </summary>
     Private Sub InitialiseForParent()
-        Dim foundForm = Me.FindForm()
-        If TypeOf foundForm Is MetroForm Then
-            If handlersInstalled AndAlso foundForm IsNot _metroForm Then
-                MetroBaseControl_HandleDestroyed(Me, EventArgs.Empty)
-            End If
-            _metroForm = DirectCast(foundForm, MetroForm)
-            If Not handlersInstalled Then
-                If _allowFormDrag Then
-                    Me.MetroForm.AddFormDragger(Me)
-                    _addedAsFormDragger = True
-                End If
-                AddHandler _metroForm.WindowActivityChanged, AddressOf MetroBaseControl_WindowActivityChanged
-                handlersInstalled = True
-            End If
-            RecreateColors()
-        End If
+        MetroBaseControl_ParentChanged(Me, EventArgs.Empty)
+        If TypeOf FindForm() Is MetroForm Then RecreateColors()
     End Sub
 
 #End Region

@@ -149,7 +149,6 @@ Partial Public Class MetroBaseLabelControl
 
     Private Sub MetroBaseLabelControl_HandleCreated(sender As Object, e As EventArgs) Handles Me.HandleCreated
         InitialiseForParent()
-        MetroBaseLabelControl_ParentChanged(Me, EventArgs.Empty)
     End Sub
 
     Private Sub MetroBaseLabelControl_ParentChanged(sender As Object, e As EventArgs) Handles Me.ParentChanged
@@ -202,19 +201,13 @@ Partial Public Class MetroBaseLabelControl
         RecreateColors()
     End Sub
 
+    ''' <summary>
+    ''' The form is hooked as on a parent change, where handlersInstalled keeps the dragger and
+    ''' handler from being added twice; a new handle on a MetroForm also recomputes the colours.
+    ''' </summary>
     Private Sub InitialiseForParent()
-        Dim foundForm = Me.FindForm
-        If TypeOf foundForm Is MetroForm Then
-            _metroForm = DirectCast(foundForm, MetroForm)
-            ' handlersInstalled keeps repeated handle creation from adding this dragger and
-            ' handler twice.
-            If Not handlersInstalled Then
-                If _allowFormDrag Then Me.MetroForm.AddFormDragger(Me)
-                AddHandler _metroForm.WindowActivityChanged, AddressOf MetroBaseLabelControl_WindowActivityChanged
-                handlersInstalled = True
-            End If
-            RecreateColors()
-        End If
+        MetroBaseLabelControl_ParentChanged(Me, EventArgs.Empty)
+        If TypeOf Me.FindForm Is MetroForm Then RecreateColors()
     End Sub
 #End Region
 

@@ -143,7 +143,6 @@ Namespace AppFramework
                             End If
                         End If
                     End While
-                    reader.Close()
                 End Using
             Catch ex As Exception
                 ' Any error discards every entry read so far.

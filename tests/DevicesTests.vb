@@ -20,7 +20,7 @@ Public Class DevicesTests
                        Assert.Equal({1, 0, 2, 0}, Devices.List.Values.Select(Function(d) If(d.IsGamepadValid, d.PlayerIndex, 0)))
                        Assert.Equal(Types.Device.BatteryTypes.NiMH, Devices.List(Devices.DeviceIndexes.Three).GamepadBatteryType)
                        Assert.Equal(Types.Device.BatteryTypes.Wired, Devices.List(Devices.DeviceIndexes.Three).HeadsetBatteryType)
-                       Assert.Equal("Nickel–Metal Hydride", Devices.List(Devices.DeviceIndexes.Three).ListViewItem.SubItems(1).Text)
+                       Assert.Equal("Nickel–Metal Hydride", Devices.List(Devices.DeviceIndexes.Three).ListViewItem.SubItems(Common.Gui.COLUMN_GAMEPAD_BATTERY_TYPE).Text)
                        Assert.False(Devices.List(Devices.DeviceIndexes.One).HasHeadset)
                        Assert.Same(Devices.List(Devices.DeviceIndexes.One), main.SelectedDevice)
                        Assert.Equal({"Gamepad", "Alkaline", "Full"}, {main.labDevice_Type.Text, main.labBattery_Type.Text, main.labBattery_Level.Text})

@@ -676,10 +676,17 @@ Namespace AppFramework
 #End Region
 
 #Region "Private Methods"
+		''' <summary>
+		''' Portable mode is on when a "portable" or "local" parameter is given, or when a file
+		''' named "portable" sits beside the executable.
+		''' </summary>
+		Friend Function IsPortableRequested() As Boolean
+			Return Parameters.Contains("portable") OrElse Parameters.Contains("local") OrElse Locations.File.Portable.ExistsOnDisk().Item1
+		End Function
+
 		Friend Sub SetupPaths(Optional isPortableModeChange As Boolean = False)
-			' Portable mode is on when a "portable" or "local" parameter is given, or when a file
-			' named "portable" sits beside the executable.
-			If Not isPortableModeChange Then _isPortable = (Parameters.Contains("portable") OrElse Parameters.Contains("local") OrElse Locations.File.Portable.ExistsOnDisk().Item1)
+			' A mode change keeps the flag its caller set.
+			If Not isPortableModeChange Then _isPortable = IsPortableRequested()
 			If Not isPortableModeChange AndAlso _isPortable Then AddLogEntryIfEnabled("Portable mode is enabled.", Logging.Levels.Debug, "Startup")
 
 			' The name is made filesystem-legal here even when an override name was given in the

@@ -487,7 +487,7 @@ Namespace AppFramework.Settings
 
             ' SetupPaths runs only after a successful copy, so the path fields keep their old
             ' values on every failure return.
-            If createPortableFileFlag Then _parent._isPortable = True
+            _parent._isPortable = _parent.IsPortableRequested()
             _parent.SetupPaths(True)
 
             Return FileResults.OK
@@ -532,7 +532,7 @@ Namespace AppFramework.Settings
             If deleteOriginal Then
                 _Path._applicationData.DeleteDirectoryFromDisk(True, False)
             End If
-            _parent._isPortable = _parent.Parameters.Contains("portable") OrElse _parent.Parameters.Contains("local")
+            _parent._isPortable = _parent.IsPortableRequested()
             _parent.SetupPaths(True)
 
             Return FileResults.OK

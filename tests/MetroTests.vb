@@ -37,7 +37,7 @@ Public Class MetroTests
     ''' The ramp behind the Editions flash and the check boxes' hover.
     ''' </summary>
     <Fact>
-    Public Sub ColorRamp_BouncesToItsPlayLimitAndKeepsItsBrushesAcrossARebuild()
+    Public Sub ColorRamp_BouncesToItsPlayLimitPlaysBackwardsAndKeepsItsBrushesAcrossARebuild()
         Using ramp As New Internal.ColorRamp(Color.Black, Color.White, 4) With {.AnimationMode = Internal.ColorRamp.AnimationModes.BoundaryBounce, .PlayLimit = 2, .AnimationInterval = 1, .CreateRampBrushes = True}
             Dim indexes As New List(Of Integer), completed As New List(Of Boolean), kept As Brush = Nothing
             AddHandler ramp.ColorChanging, Sub(sender, e)
@@ -45,14 +45,24 @@ Public Class MetroTests
                                                completed.Add(e.IsCompleted)
                                                kept = e.Brush
                                            End Sub
-            ramp.StartAnimation()
-            Dim watch = Stopwatch.StartNew()
-            Do While ramp.IsAnimating AndAlso watch.Elapsed.TotalSeconds < 5
-                Application.DoEvents()
-                Threading.Thread.Sleep(5)
-            Loop
+            Dim play = Sub()
+                           indexes.Clear()
+                           ramp.StartAnimation()
+                           Dim watch = Stopwatch.StartNew()
+                           Do While ramp.IsAnimating AndAlso watch.Elapsed.TotalSeconds < 5
+                               Application.DoEvents()
+                               Threading.Thread.Sleep(5)
+                           Loop
+                       End Sub
+            play()
             Assert.Equal({1, 2, 3, 2, 1, 0, 1, 2, 3}, indexes)
             Assert.Equal(Enumerable.Repeat(False, 8).Concat({True}), completed)
+
+            ' Backwards, as a check box fades its hover out, one play runs from the end colour down.
+            ramp.AnimationMode = Internal.ColorRamp.AnimationModes.Once
+            ramp.Direction = Internal.ColorRamp.Directions.Backwards
+            play()
+            Assert.Equal({2, 1, 0}, indexes)
 
             ' A check box keeps the brush it was handed; a rebuild with new colours must not release it.
             ramp.EndColor = Color.Green

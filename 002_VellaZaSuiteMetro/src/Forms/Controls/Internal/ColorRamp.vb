@@ -303,14 +303,15 @@ Namespace Forms.Controls.Internal
                 Next
             End Using
 
-            ' The index is reset to 0 whatever the Direction is. A forward tick advances before
-            ' raising, so the first colour reported by the timer is Ramp(1).
-            Me._rampIndex = 0
+            ' The index is reset to the start of the Direction: 0 forwards, the last index
+            ' backwards. A tick moves before raising, so a forward timer first reports Ramp(1).
+            Me._rampIndex = If(Me._direction = ColorRamp.Directions.Backwards, Me._ramp.Count - 1, 0)
 
         End Sub
 
         Public Sub StartAnimation(ByVal startColor As System.Drawing.Color, ByVal endColor As System.Drawing.Color)
-            ' StartAnimation rebuilds the ramp with the new colours and restarts from index 0.
+            ' StartAnimation rebuilds the ramp with the new colours and restarts from the start of
+            ' its Direction.
             Me.StopAnimation()
             Me.StartColor = startColor
             Me.EndColor = endColor

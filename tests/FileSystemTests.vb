@@ -51,13 +51,20 @@ Public Class FileSystemTests
         ' Theme.Apply picks entries by class name, so each must come back as the class it was saved as.
         Dim theme As New Theme() With {.ThemeInfo = New ThemeInfo("Orange", New Version(1, 2))}
         theme.Controls.Add(New BaseControls.WinForms.Button With {.Name = "cmdOkay", .BackColor = Color.Orange, .BackgroundImage = New Bitmap(3, 2)})
+        theme.Controls.Add(New BaseControls.Custom.GradientPanel With {.TitleFont = FontFamily.GenericMonospace.Name, .TitleFontSize = 20, .TitleFontStyle = FontStyle.Italic, .TitleBodyOffset = New Point(3, 4)})
         Dim themeFile As String = Path.Combine(folder, "Orange.jso")
 
         theme.Save(themeFile)
         Dim loaded = FS.File.Serializer.LoadJson(Of Theme)(themeFile, SerializerOptions.None)
 
-        Dim button = Assert.IsType(Of BaseControls.WinForms.Button)(Assert.Single(loaded.Controls))
+        Assert.Equal(2, loaded.Controls.Count)
+        Dim button = Assert.IsType(Of BaseControls.WinForms.Button)(loaded.Controls(0))
         Assert.Equal(("cmdOkay", Color.Orange, New Size(3, 2)), (button.Name, button.BackColor, button.BackgroundImage.Size))
+        ' The panel entry's title settings reach the panel it is applied to.
+        Using panel As New VellaZa.Suite.Controls.GradientPanel()
+            Assert.IsType(Of BaseControls.Custom.GradientPanel)(loaded.Controls(1)).Apply(panel)
+            Assert.Equal((FontFamily.GenericMonospace.Name, 20.0F, FontStyle.Italic, New Point(3, 4)), (panel.TitleFont.Name, panel.TitleFont.Size, panel.TitleFont.Style, panel.TitleBodyOffset))
+        End Using
         Assert.Equal(("Orange", New Version(1, 2)), (loaded.ThemeInfo.Name, loaded.ThemeInfo.Version))
     End Sub
 

@@ -600,6 +600,14 @@ Namespace AppFramework.Theming.BaseControls.Custom
             If _titleColor <> transform.TitleColor Then _
                 transform.TitleColor = _titleColor
 
+            If _titleBodyOffset <> transform.TitleBodyOffset Then _
+                transform.TitleBodyOffset = _titleBodyOffset
+
+            ' An empty TitleFont keeps the panel's font family; the size and style always apply.
+            Dim titleFontName As String = If(_titleFont <> "", _titleFont, transform.TitleFont.Name)
+            If titleFontName <> transform.TitleFont.Name OrElse _titleFontSize <> transform.TitleFont.Size OrElse _titleFontStyle <> transform.TitleFont.Style Then _
+                transform.TitleFont = New Font(titleFontName, _titleFontSize, _titleFontStyle)
+
         End Sub
 
         ''' <summary>

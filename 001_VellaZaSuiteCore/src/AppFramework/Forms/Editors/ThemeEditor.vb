@@ -395,6 +395,8 @@ Public Class ThemeEditor
         End With
     End Sub
     Private Sub AddNewControl(newControl As BaseControl, Optional deferSelection As Boolean = False)
+        ' The menus hand in the shared pool entry, so the theme gets a fresh entry of its kind.
+        newControl = DirectCast(Activator.CreateInstance(newControl.GetType()), BaseControl)
         _activeTheme.Controls.Add(newControl)
         Dim lvi As ListViewItem = AddThemeControlPart(newControl)
 

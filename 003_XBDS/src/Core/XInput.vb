@@ -61,14 +61,14 @@ Public Class XInput
 
     Public Shared Function GetState(ByVal deviceIndex As Integer, ByRef state As XInputState) As Boolean
         If AppSettings.Advanced.XInputVersion = Types.SettingsClasses.Advanced.XInputVersionsUser.XInput14 Then
-            Return XInput14.XInputGetState(deviceIndex, state)
+            Return XInput14.XInputGetState(deviceIndex, state) = 0
         ElseIf AppSettings.Advanced.XInputVersion = Types.SettingsClasses.Advanced.XInputVersionsUser.XInput13 Then
-            Return XInput13.XInputGetState(deviceIndex, state)
+            Return XInput13.XInputGetState(deviceIndex, state) = 0
         Else
             If VellaZa.Suite.Metro.Utility.OperatingSystem.IsWindows8orAbove Then
-                Return XInput14.XInputGetState(deviceIndex, state)
+                Return XInput14.XInputGetState(deviceIndex, state) = 0
             Else
-                Return XInput13.XInputGetState(deviceIndex, state)
+                Return XInput13.XInputGetState(deviceIndex, state) = 0
             End If
         End If
     End Function
@@ -80,7 +80,7 @@ Public Class XInput
     Public Class XInput13
         Friend Declare Function XInputGetBatteryInformation Lib "xinput1_3.dll" (ByVal uJoyID As Integer, ByVal devType As UInteger, ByRef pBatteryInformation As XInputBatteryInformation) As Short
 
-        Friend Declare Function XInputGetState Lib "xinput1_3.dll" (ByVal dwUserIndex As Integer, ByRef pState As XInputState) As Boolean
+        Friend Declare Function XInputGetState Lib "xinput1_3.dll" (ByVal dwUserIndex As Integer, ByRef pState As XInputState) As Integer
 
         Friend Declare Function XInputSetState Lib "xinput1_3.dll" (ByVal dwUserIndex As Integer, ByRef pVibration As XInputVibration) As Short
 
@@ -97,7 +97,7 @@ Public Class XInput
     Public Class XInput14
         Friend Declare Function XInputGetBatteryInformation Lib "xinput1_4.dll" (ByVal uJoyID As Integer, ByVal devType As UInteger, ByRef pBatteryInformation As XInputBatteryInformation) As Short
 
-        Friend Declare Function XInputGetState Lib "xinput1_4.dll" (ByVal dwUserIndex As Integer, ByRef pState As XInputState) As Boolean
+        Friend Declare Function XInputGetState Lib "xinput1_4.dll" (ByVal dwUserIndex As Integer, ByRef pState As XInputState) As Integer
 
         Friend Declare Function XInputSetState Lib "xinput1_4.dll" (ByVal dwUserIndex As Integer, ByRef pVibration As XInputVibration) As Short
 

@@ -195,7 +195,7 @@ Public Class XInput
         ForceFeedback = &H1
         Wireless = &H2
         PluginModules = &H8
-        NoNavigation = &HA
+        NoNavigation = &H10
     End Enum
 
     <ComponentModel.EditorBrowsable(ComponentModel.EditorBrowsableState.Advanced), Xml.Serialization.XmlType("PadStatus.Core.XInput.XInputVersions")> Public Enum XInputVersions As Integer

@@ -48,11 +48,7 @@ Public Class MetroTests
             Dim play = Sub()
                            indexes.Clear()
                            ramp.StartAnimation()
-                           Dim watch = Stopwatch.StartNew()
-                           Do While ramp.IsAnimating AndAlso watch.Elapsed.TotalSeconds < 5
-                               Application.DoEvents()
-                               Threading.Thread.Sleep(5)
-                           Loop
+                           ProgramTests.PumpUntil(Function() Not ramp.IsAnimating)
                        End Sub
             play()
             Assert.Equal({1, 2, 3, 2, 1, 0, 1, 2, 3}, indexes)

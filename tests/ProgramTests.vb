@@ -132,7 +132,7 @@ Public MustInherit Class ProgramTests
         Return shown
     End Function
 
-    Protected Shared Sub PumpUntil(done As Func(Of Boolean))
+    Friend Shared Sub PumpUntil(done As Func(Of Boolean))
         Dim deadline = Date.Now.AddSeconds(20)
         While Not done() AndAlso Date.Now < deadline
             Application.DoEvents()
